@@ -1,0 +1,54 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label24 As Label
+    Friend WithEvents Label57 As Label
+    Friend WithEvents DVmax As TextBox
+    Friend WithEvents Label50 As Label
+    Friend WithEvents DVmin As TextBox
+    Friend WithEvents Label68 As Label
+    Friend WithEvents Label61 As Label
+    Friend WithEvents pgePowers As TabPage
+    Friend WithEvents rdNorreLor3E As RadioButton
+    Friend WithEvents rdNorreLor3 As RadioButton
+    Friend WithEvents Enable_3Phase_Group_on_1_2_3 As CheckBox
+    Friend WithEvents Enable_3Phase_Circuit As CheckBox
+    Friend WithEvents Label88 As Label
+    Friend WithEvents Label86 As Label
+    Friend WithEvents Label81 As Label
+    Friend WithEvents Label72 As Label
+    Friend WithEvents Enable_1Phase_Group_1 As CheckBox
+    Friend WithEvents Enable_2_Phase_Circuit As CheckBox
+    Friend WithEvents Enable_3Phase_Group_on_6_7_8 As CheckBox
+    Friend WithEvents Enable_3Phase_Group_on_12_13_14 As CheckBox
+    Friend WithEvents Enable_3Phase_Group_on_9_10_11 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_2 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_3 As CheckBox
+    Friend WithEvents gb6channel As GroupBox
+    Friend WithEvents gb8channel As GroupBox
+    Friend WithEvents Current_I1_associated_to_Voltage As Panel
+    Friend WithEvents Current_I2_associated_to_Voltage As Panel
+    Friend WithEvents Current_I4_associated_to_Voltage As Panel
+    Friend WithEvents Current_I8_associated_to_Voltage As Panel
+    Friend WithEvents Current_I7_associated_to_Voltage As Panel
+    Friend WithEvents Current_I6_associated_to_Voltage As Panel
+    Friend WithEvents Current_I5_associated_to_Voltage As Panel
+    Friend WithEvents Current_I14_associated_to_Voltage As Panel
+    Friend WithEvents Current_I13_associated_to_Voltage As Panel
+    Friend WithEvents Current_I12_associated_to_Voltage As Panel
+    Friend WithEvents Current_I11_associated_to_Voltage As Panel
+    Friend WithEvents Current_I10_associated_to_Voltage As Panel
+    Friend WithEvents Current_I9_associated_to_Voltage As Panel
+    Friend WithEvents Label94 As Label
+    Friend WithEvents Enable_1Phase_Group_8 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_7 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_6 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_5 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_4 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_14 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_13 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_12 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_11 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_10 As CheckBox
+    Friend WithEvents Enable_1Phase_Group_9 As CheckBox
+End Class

@@ -1,0 +1,50 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Filter_Setting As System.Windows.Forms.ComboBox
+    Friend WithEvents lbFilter_Setting As System.Windows.Forms.Label
+    Friend WithEvents lbPhasor_Measurements_Per_Second As System.Windows.Forms.Label
+    Friend WithEvents Name_of_1Phase_Load_14 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_13 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_12 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_11 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_10 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_9 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_8 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_7 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_6 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_5 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_4 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_3 As TextBox
+    Friend WithEvents Name_of_1Phase_Load_2 As TextBox
+    Friend WithEvents CT_TypeA As ComboBox
+    Friend WithEvents Name_of_3Phase_Load_on_12_13_14 As TextBox
+    Friend WithEvents Name_of_3Phase_Load_on_9_10_11 As TextBox
+    Friend WithEvents Name_of_3Phase_Load_on_6_7_8 As TextBox
+    Friend WithEvents Name_of_3Phase_Load_on_1_2_3 As TextBox
+    Friend WithEvents I1L1 As CheckBox
+    Friend WithEvents I1L2 As CheckBox
+    Friend WithEvents I1L3 As CheckBox
+    Friend WithEvents I14L1 As CheckBox
+    Friend WithEvents I14L2 As CheckBox
+    Friend WithEvents I14L3 As CheckBox
+    Friend WithEvents I13L1 As CheckBox
+    Friend WithEvents I13L2 As CheckBox
+    Friend WithEvents I13L3 As CheckBox
+    Friend WithEvents I12L1 As CheckBox
+    Friend WithEvents I12L2 As CheckBox
+    Friend WithEvents I12L3 As CheckBox
+    Friend WithEvents I11L1 As CheckBox
+    Friend WithEvents I11L2 As CheckBox
+    Friend WithEvents I11L3 As CheckBox
+    Friend WithEvents I10L1 As CheckBox
+    Friend WithEvents I10L2 As CheckBox
+    Friend WithEvents I10L3 As CheckBox
+    Friend WithEvents I9L1 As CheckBox
+    Friend WithEvents I9L2 As CheckBox
+    Friend WithEvents I9L3 As CheckBox
+    Friend WithEvents I8L1 As CheckBox
+    Friend WithEvents I8L2 As CheckBox
+    Friend WithEvents I8L3 As CheckBox
+    Friend WithEvents I7L1 As CheckBox
+End Class

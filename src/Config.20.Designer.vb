@@ -1,0 +1,63 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Enable_DIG1_Events As CheckBox
+    Friend WithEvents Label172 As Label
+    Friend WithEvents Label171 As Label
+    Friend WithEvents lbDual As Label
+    Friend WithEvents Label169 As Label
+    Friend WithEvents Label163 As Label
+    Friend WithEvents lbTrigger_Relay_On_AN3_AN4_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_AN4_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_AN3_AN4_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN4_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN3_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN3_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_2_High_Humidity As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_2_Low_Humidity As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_2_Overtemperature As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_2_Undertemperature As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_1_High_Humidity As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_1_Low_Humidity As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_1_Overtemperature As Label
+    Friend WithEvents lbTrigger_Relay_On_Probe_1_Undertemperature As Label
+    Friend WithEvents lbTrigger_Relay_On_DIG1_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_DIG1_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN1_AN2_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_AN2_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_AN1_Swell As Label
+    Friend WithEvents lbTrigger_Relay_On_AN1_AN2_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN1_Dip As Label
+    Friend WithEvents lbTrigger_Relay_On_AN2_Dip As Label
+    Friend WithEvents lblInvert As Label
+    Friend WithEvents Invert_Current_I6_Channel As CheckBox
+    Friend WithEvents Invert_Current_I7_Channel As CheckBox
+    Friend WithEvents Invert_Current_I8_Channel As CheckBox
+    Friend WithEvents lbCurrent_I6_Input_Connected_To As Label
+    Friend WithEvents lbCurrent_I8_Input_Connected_To As Label
+    Friend WithEvents lbCurrent_I7_Input_Connected_To As Label
+    Friend WithEvents Current_I8_Input_Connected_To As ComboBox
+    Friend WithEvents Current_I6_Input_Connected_To As ComboBox
+    Friend WithEvents Current_I7_Input_Connected_To As ComboBox
+    Friend WithEvents Label173 As Label
+    Friend WithEvents Label170 As Label
+    Friend WithEvents Current_I8_Transformer_Type As ComboBox
+    Friend WithEvents Current_I7_Transformer_Type As ComboBox
+    Friend WithEvents lbCurrent_I8_Transformer_Type As Label
+    Friend WithEvents lbCurrent_I7_Transformer_Type As Label
+    Friend WithEvents Current_I6_Transformer_Type As ComboBox
+    Friend WithEvents lbCurrent_I6_Transformer_Type As Label
+    Friend WithEvents Current_I6_Transformer_Ratio As TextBox
+    Friend WithEvents Current_I8_Transformer_Ratio As TextBox
+    Friend WithEvents Current_I7_Transformer_Ratio As TextBox
+    Friend WithEvents Label176 As Label
+    Friend WithEvents CT_TypeB As ComboBox
+    Friend WithEvents CT_TypeC As ComboBox
+    Friend WithEvents CT_TypeD As ComboBox
+    Friend WithEvents CT_TypeE As ComboBox
+    Friend WithEvents CT_TypeF As ComboBox
+    Friend WithEvents lbRecord_Current_I6_Channel As Label
+    Friend WithEvents Record_Current_I6_Channel As ComboBox
+    Friend WithEvents lbRecord_Current_I7_Channel As Label
+
+End Class

@@ -1,0 +1,60 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents I7I2 As CheckBox
+    Friend WithEvents I7I3 As CheckBox
+    Friend WithEvents I6I1 As CheckBox
+    Friend WithEvents I6I2 As CheckBox
+    Friend WithEvents I6I3 As CheckBox
+    Friend WithEvents Label231 As Label
+    Friend WithEvents Label232 As Label
+    Friend WithEvents Label233 As Label
+    Friend WithEvents I14I1 As CheckBox
+    Friend WithEvents I14I2 As CheckBox
+    Friend WithEvents I14I3 As CheckBox
+    Friend WithEvents I13I1 As CheckBox
+    Friend WithEvents I13I2 As CheckBox
+    Friend WithEvents I13I3 As CheckBox
+    Friend WithEvents I12I1 As CheckBox
+    Friend WithEvents I12I2 As CheckBox
+    Friend WithEvents I12I3 As CheckBox
+    Friend WithEvents I11I1 As CheckBox
+    Friend WithEvents I11I2 As CheckBox
+    Friend WithEvents I11I3 As CheckBox
+    Friend WithEvents I10I1 As CheckBox
+    Friend WithEvents I10I2 As CheckBox
+    Friend WithEvents I10I3 As CheckBox
+    Friend WithEvents I9I1 As CheckBox
+    Friend WithEvents I9I2 As CheckBox
+    Friend WithEvents I9I3 As CheckBox
+    Friend WithEvents lbLoads_Triggering_Source As Label
+    Friend WithEvents Loads_Triggering_Source As ComboBox
+    Friend WithEvents Test As ToolStripMenuItem
+    Friend WithEvents FileToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents chkATT2a As CheckBox
+    Friend WithEvents lbDCCurSensor As Label
+    Friend WithEvents DCCurrSensor As ComboBox
+    Friend WithEvents lbDCCurSensor34 As Label
+    Friend WithEvents DCCurrSensor34 As ComboBox
+    Friend WithEvents chkATT2b As CheckBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents RM8_Averaging_Period_in_Seconds As NumericUpDown
+    Friend WithEvents lbRM8_Averaging_Period_in_Seconds As Label
+    Friend WithEvents lbDNP3_Connection_IP As Label
+    Friend WithEvents DNP3_Connection_IP As TextBox
+    Friend WithEvents Current_I8_Range As ComboBox
+    Friend WithEvents lbCurrent_I8_Range As Label
+    Friend WithEvents Current_I7_Range As ComboBox
+    Friend WithEvents lbCurrent_I7_Range As Label
+    Friend WithEvents Current_I6_Range As ComboBox
+    Friend WithEvents lbCurrent_I6_Range As Label
+    Friend WithEvents Current_I5_Range As ComboBox
+    Friend WithEvents lbCurrent_I5_Range As Label
+    Friend WithEvents Current_I4_Range As ComboBox
+    Friend WithEvents lbCurrent_I4_Range As Label
+    Friend WithEvents Current_I1_Range As ComboBox
+    Friend WithEvents lbCurrent_I1_Range As Label
+    Friend WithEvents MyCustomizedToolTip As CustomizedToolTip
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents gbDriveScanModel As System.Windows.Forms.GroupBox
+    Friend WithEvents lbDriveScan_Model As System.Windows.Forms.Label
+    Friend WithEvents DriveScan_Model As System.Windows.Forms.TextBox
+    Friend WithEvents PictureBox305 As System.Windows.Forms.PictureBox
+    Friend WithEvents DS_model As System.Windows.Forms.ComboBox
+    Friend WithEvents Label125 As System.Windows.Forms.Label
+    Friend WithEvents Label136 As System.Windows.Forms.Label
+    Friend WithEvents Label124 As System.Windows.Forms.Label
+    Friend WithEvents Label132 As System.Windows.Forms.Label
+    Friend WithEvents DS_CT_ratio As System.Windows.Forms.ComboBox
+    Friend WithEvents DS_PT_AN_ratio As System.Windows.Forms.ComboBox
+    Friend WithEvents lbDS_Comm As System.Windows.Forms.Label
+    Friend WithEvents DS_Comm As System.Windows.Forms.ComboBox
+    Friend WithEvents lbDS_CT_ratio As System.Windows.Forms.Label
+    Friend WithEvents lbDS_PT_AN_ratio As System.Windows.Forms.Label
+    Friend WithEvents lbDS_model As System.Windows.Forms.Label
+    Friend WithEvents lbIP_Address_Method2 As System.Windows.Forms.Label
+    Friend WithEvents IP_Address_Method2 As System.Windows.Forms.ComboBox
+    Friend WithEvents lbIP_Address2 As System.Windows.Forms.Label
+    Friend WithEvents lbIP_Mask2 As System.Windows.Forms.Label
+    Friend WithEvents lbIP_Gateway2 As System.Windows.Forms.Label
+    Friend WithEvents lbIP_DNS12 As System.Windows.Forms.Label
+    Friend WithEvents lbIP_DNS22 As System.Windows.Forms.Label
+    Friend WithEvents IP_Mask2 As System.Windows.Forms.TextBox
+    Friend WithEvents IP_Address2 As System.Windows.Forms.TextBox
+    Friend WithEvents IP_Gateway2 As System.Windows.Forms.TextBox
+    Friend WithEvents IP_DNS22 As System.Windows.Forms.TextBox
+    Friend WithEvents IP_DNS12 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I14_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I13_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I12_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I11_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I10_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I9_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I8_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I7_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_I6_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents AN1_E_Channel_Name2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label140 As System.Windows.Forms.Label
+    Friend WithEvents AN3_E_Channel_Name2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label144 As System.Windows.Forms.Label
+    Friend WithEvents AN2_E_Channel_Name2 As System.Windows.Forms.TextBox
+    Friend WithEvents AN3_E_Channel_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents AN2_E_Channel_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents AN1_E_Channel_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents Current_Transformer_Ratio2b As System.Windows.Forms.TextBox
+    Friend WithEvents Current_Transformer_Ratio2a As System.Windows.Forms.TextBox
+    Friend WithEvents Current_Transformer_Ratio2 As System.Windows.Forms.TextBox
+    Friend WithEvents lbEnable_1_Min_PQDIF_Indexing As System.Windows.Forms.Label
+    Friend WithEvents Enable_1_Min_PQDIF_Indexing As System.Windows.Forms.CheckBox
+    Friend WithEvents PictureBox195 As System.Windows.Forms.PictureBox
+    Friend WithEvents Probe_B_Tilt_Orientation_Change_Mode As System.Windows.Forms.CheckBox
+End Class
