@@ -256,4 +256,44 @@ Partial Public Class Config
         passwords = {FTP_Password_1, FTP_Password_2, FTP_Password_3, FTP_Password_4, FTP_Password_5, HTTP_Password, HTTP_Admin_Password, SNMP_V3_Auth_Password, SNMP_V3_Priv_Password, SSH_Console_Password, NorreLor_Email_Password, FTP_Push_Password, Display_Passcode}
     End Sub
 
+    ' TODO: Field checks (issue 4)
+    Private majordipFlag As Integer
+    Private NetworkResult As Integer
+    Private FixVoltConn As Integer
+    ' TODO: issue 4
+    Private Sub checkNumericTextboxes(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub Check_Ratios(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub majorDipFields(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkPorts(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkEmails(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkURLs(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkPasswords(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkEmptyText(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub checkSameText(sender As Object, e As EventArgs)
+    End Sub
+    ' TODO: issue 4
+    Private Sub verifyEmailBlanks(ByVal firstTo As Integer, ByVal lastTo As Integer, ByVal firstCopy As Integer, ByVal lastCopy As Integer, ByVal box As TextBox)
+    End Sub
+    ' TODO: issue 4
+    Private Function flagIPFixed() As Integer
+        Return 0
+    End Function
+
+
 End Class

@@ -1,0 +1,6 @@
+Partial Public Class Config
+    Inherits System.Windows.Forms.Form
+
+    ' TODO: issue 6: Channel settings (EVENTS.md group B)
+
+End Class
