@@ -504,6 +504,7 @@ Partial Public Class Config
         ' The selected tab is drawn unscaled at the top-left of the margin bounds, as a single
         ' page.
         TabPage.DrawToBitmap(bitMap, TabPage.DisplayRectangle)
+        drawChildren(TabPage, bitMap, Point.Empty)
         e.Graphics.DrawImage(bitMap, e.MarginBounds.X, e.MarginBounds.Y, bitMap.Width, bitMap.Height)
         bitMap.Dispose()
         bitMap = Nothing

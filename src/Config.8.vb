@@ -54,6 +54,21 @@ Partial Public Class Config
         End If
     End Sub
 
+    ''' <summary>
+    ''' Draws the visible children of parent onto bitMap at their places. Mono's DrawToBitmap paints
+    ''' a control alone, without what it holds, so a printed page draws its children in turn.
+    ''' </summary>
+    Private Shared Sub drawChildren(ByVal parent As Control, ByVal bitMap As Bitmap, ByVal offset As Point)
+        For i As Integer = parent.Controls.Count - 1 To 0 Step -1
+            Dim child As Control = parent.Controls(i)
+            If child.Visible Then
+                Dim place As New Point(offset.X + child.Left, offset.Y + child.Top)
+                child.DrawToBitmap(bitMap, New Rectangle(place, child.Size))
+                drawChildren(child, bitMap, place)
+            End If
+        Next
+    End Sub
+
     '/// Helpers: each sets one property of every object handed to it.
     Private Sub enable_disable_Obj(ByVal state As Boolean, ByVal ParamArray objs() As Object)
         For Each obj As Object In objs

@@ -357,7 +357,7 @@ Partial Class Config
                         box.Minimum = Decimal.Parse(parts(0), Globalization.CultureInfo.InvariantCulture)
                         box.Maximum = Decimal.Parse(parts(1), Globalization.CultureInfo.InvariantCulture)
                         If parts.Count > 2 Then box.DecimalPlaces = parts(2) : box.Increment = 1 / 10 ^ box.DecimalPlaces
-                    ElseIf Not TypeOf ctrl Is TextBox AndAlso Not TypeOf ctrl Is Panel Then
+                    ElseIf Not TypeOf ctrl Is TextBox AndAlso (TypeOf ctrl Is TabPage OrElse Not TypeOf ctrl Is Panel) Then
                         setLayoutText(ctrl, If(parts.Count > 0, parts(0), If(members.ContainsKey("lb" & ctrl.Name) AndAlso TypeOf ctrl Is CheckBox, "", Nothing)))
                     End If
                     row.Add(ctrl)
@@ -387,6 +387,7 @@ Partial Class Config
         menu.Items.AddRange({FileToolStripMenuItem, HelpToolStripMenuItem})
         AddHandler PrintDocument1.PrintPage, AddressOf PrintDocument1_PrintPage
         StatusStrip1.Items.Add(myStatusLabel1)
+        StatusStrip1.MinimumSize = New Size(0, 22)
         treeConfig.Dock = DockStyle.Left
         treeConfig.Width = 230
         treeConfig.HideSelection = False
@@ -461,6 +462,7 @@ Partial Class Config
                 ElseIf TypeOf ctrl Is Button Then
                     ctrl.Size = New Size(Math.Max(100, ctrl.PreferredSize.Width + 10), 26)
                 Else
+                    CType(ctrl, Object).AutoSize = True
                     ctrl.Size = ctrl.PreferredSize
                 End If
                 ctrl.Location = New Point(x, y)

@@ -11,6 +11,7 @@ Partial Class Help
         Me.TextBox1.Multiline = True
         Me.TextBox1.Name = "TextBox1"
         Me.TextBox1.ReadOnly = True
+        Me.TextBox1.TabStop = False
         Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.TextBox1.Text = "Using the configurator" & vbCrLf & vbCrLf &
             "1. File > Open loads a device's Setup.ini; a new setup starts from the defaults." & vbCrLf &

@@ -3,12 +3,44 @@ Public Class WindowTests
 
     <Test>
     Public Sub StartsWithATreeNodeForEveryPage()
-        Using form As New PelteMex.Config(False)
-            form.Show()
+        Using form = NewWindow()
             Assert.AreEqual(form.ConfigTab.TabPages.Count, form.treeConfig.Nodes.Count)
             For Each page As TabPage In form.ConfigTab.TabPages
-                Assert.IsTrue(form.treeConfig.Nodes.ContainsKey(page.Name), page.Name)
+                Assert.IsNotEmpty(page.Text)
+                Assert.AreEqual(page.Text, form.treeConfig.Nodes(page.Name).Text)
             Next
+            Assert.AreEqual(form.RelayTab.TabPages.Count, form.treeConfig.Nodes("pgeRelay").Nodes.Count)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub SelectingANodeShowsItsPageAndInnerTab()
+        Using form = NewWindow()
+            form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeTrend")
+            Assert.AreSame(form.pgeTrend, form.ConfigTab.SelectedTab)
+            form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeTrigAux").Nodes("TabPage3")
+            Assert.AreSame(form.pgeTrigAux, form.ConfigTab.SelectedTab)
+            Assert.AreSame(form.TabPage3, form.ANTabControl.SelectedTab)
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub PrintPreviewRendersTheCurrentPage()
+        Using form = NewWindow()
+            form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeACV")
+            Application.DoEvents()
+            Dim preview As New Drawing.Printing.PreviewPrintController
+            form.PrintDocument1.PrintController = preview
+            form.PrintDocument1.Print()
+            Dim page As Drawing.Bitmap = preview.GetPreviewPageInfo()(0).Image
+            ' The page's first label is drawn in dark text near the top left of the margins.
+            Dim dark As Integer = 0
+            For x As Integer = 100 To 400
+                For y As Integer = 100 To 140
+                    If page.GetPixel(x, y).GetBrightness() < 0.3 Then dark += 1
+                Next
+            Next
+            Assert.Greater(dark, 20)
         End Using
     End Sub
 
