@@ -79,7 +79,7 @@ Partial Public Class Config
         End If
     End Sub
 
-    Private Sub tabPages_Leave(sender As Object, e As EventArgs) Handles pgeGenInfo.Leave, pgeACV.Leave, pgeACC.Leave, pgeAuxIn.Leave, pgeTrigVolt.Leave, pgeTrigCur.Leave, pgeTrigAux.Leave, pgeEnv1.Leave, pgeTrend.Leave, pgeComm.Leave, pgeEmailOut.Leave, pgeModSnmp.Leave, pgeAdC.Leave, pgeSecurity.Leave, pgeAddTrigCur.Leave
+    Private Sub tabPages_Leave(sender As Object, e As EventArgs) Handles pgeGenInfo.Leave, pgeACV.Leave, pgeACC.Leave, pgeAuxIn.Leave, pgeTrigVolt.Leave, pgeTrigCur.Leave, pgeTrigAux.Leave, pgeEnv1.Leave, pgeTrend.Leave, pgeComm.Leave, pgeEmailOut.Leave, pgeModSnmp.Leave, pgeAdC.Leave, pgeSecurity.Leave, pgeAddTrigCur.Leave, pgeDStream.Leave, pgeMains.Leave, pgeEmailS.Leave, pgeEmailIn.Leave, pgeIOT.Leave
         ' ConfigTab_Selecting reads this flag to refuse the next tab change while the page still
         ' has errors.
         tabLeaveFlag = getLeaveFlag(sender)

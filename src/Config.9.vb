@@ -152,18 +152,18 @@ Partial Public Class Config
             New Limits(Max_I14_Current_of_Interest_in_Amps, 0, 100000, "AUTO"),
             New Limits(Min_Frequency_of_Interest_in_Percent_of_Nominal, 90, 110),
             New Limits(Max_Frequency_of_Interest_in_Percent_of_Nominal, 90, 110),
-            New Limits(Min_AN1_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN1_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Min_AN2_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN2_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Min_AN1_AN2_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN1_AN2_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Min_AN3_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN3_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Min_AN4_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN4_E_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Min_AN3_AN4_of_Interest_in_RMS_volts, -1000000, 1000000),
-            New Limits(Max_AN3_AN4_of_Interest_in_RMS_volts, -1000000, 1000000),
+            New Limits(Min_AN1_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN1_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Min_AN2_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN2_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Min_AN1_AN2_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN1_AN2_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Min_AN3_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN3_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Min_AN4_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN4_E_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Min_AN3_AN4_of_Interest_in_RMS_volts, 0, 1000000),
+            New Limits(Max_AN3_AN4_of_Interest_in_RMS_volts, 0, 1000000),
             New Limits(Min_Baro_Pressure_of_Interest_in_hPa, 300, 1100),
             New Limits(Max_Baro_Pressure_of_Interest_in_hPa, 300, 1100),
             New Limits(Max_Voltage_Unbalance_of_Interest_in_Percent, 0, 100),
@@ -256,44 +256,199 @@ Partial Public Class Config
         passwords = {FTP_Password_1, FTP_Password_2, FTP_Password_3, FTP_Password_4, FTP_Password_5, HTTP_Password, HTTP_Admin_Password, SNMP_V3_Auth_Password, SNMP_V3_Priv_Password, SSH_Console_Password, NorreLor_Email_Password, FTP_Push_Password, Display_Passcode}
     End Sub
 
-    ' TODO: Field checks (issue 4)
+    ' 1 while the major-dip levels and durations disagree; ConfigTab_Selecting then keeps the tab.
     Private majordipFlag As Integer
+    ' flagIPFixed's last result, as getLeaveFlag reads it.
     Private NetworkResult As Integer
+    ' Nothing raises it yet; a positive value would keep the tab as majordipFlag does.
     Private FixVoltConn As Integer
-    ' TODO: issue 4
+
+    Const rangeMsg As String = "The minimum must not be above the maximum"
+    Const dipLevelMsg As String = "Each major dip level must be below the level set before it"
+    Const dipDurationMsg As String = "The duration must be above 0 while its level is set"
+    Const blankToMsg As String = "The event summary needs at least one To recipient"
+    Const sameSerialMsg As String = "Probe A and probe B cannot have the same serial number"
+
+    ''' <summary>
+    ''' A numeric box: a number (local decimal separator) within its entry's limits, or the entry's
+    ''' word; a Min_/Max_ (or ...min/...max) pair also keeps its minimum at most its maximum. A
+    ''' disabled box holds no error.
+    ''' </summary>
     Private Sub checkNumericTextboxes(sender As Object, e As EventArgs)
+        Dim index As Integer = Array.FindIndex(numericTextBox, Function(f) f.myBox Is sender)
+        Dim name As String = sender.Name
+        Dim isMin As Boolean = name.StartsWith("Min_") OrElse name.EndsWith("min")
+        Dim other As Integer = If(isMin, index + 1, index - 1)
+        Dim partner As String = ""
+        If name.StartsWith("Min_") OrElse name.StartsWith("Max_") Then
+            partner = If(isMin, "Max", "Min") & name.Substring(3)
+        ElseIf name.EndsWith("min") OrElse name.EndsWith("max") Then
+            partner = name.Substring(0, name.Length - 3) & If(isMin, "max", "min")
+        End If
+
+        If Not sender.Enabled Then
+            setErrorProvider(ErrorProvider1, sender, "")
+            Exit Sub
+        End If
+        setErrorProvider(ErrorProvider1, sender, limitError(numericTextBox(index)))
+        ' The pair is compared only while both hold values their own limits accept.
+        If partner <> "" AndAlso ErrorProvider1.GetError(sender) = "" AndAlso other >= 0 AndAlso other <= UBound(numericTextBox) AndAlso numericTextBox(other).myBox.Name = partner Then
+            Dim partnerError As String = ErrorProvider1.GetError(numericTextBox(other).myBox)
+            If (partnerError = "" OrElse partnerError = rangeMsg) AndAlso isWrongRange(numericTextBox, index, Math.Min(index, other) Mod 2 = 0, False) Then
+                setErrorProvider(ErrorProvider1, sender, rangeMsg)
+            End If
+        End If
     End Sub
-    ' TODO: issue 4
+
+    ''' <summary>
+    ''' The error for an entry's text: "" when it is its word or a number within its limits.
+    ''' </summary>
+    Private Function limitError(entry As Limits) As String
+        Dim value As Decimal
+        If entry.word <> "" AndAlso entry.myBox.Text = entry.word Then Return ""
+        If isNumber(entry.myBox.Text, value) AndAlso value >= entry.minValue AndAlso value <= entry.maxValue Then Return ""
+        Return "Invalid value" & vbCrLf & "Enter a number from " & entry.minValue & " to " & entry.maxValue & If(entry.word = "", "", " or " & entry.word) & " (decimal separator " & decpoint & ")"
+    End Function
+
+    Private Function isNumber(text As String, ByRef value As Decimal) As Boolean
+        Return Decimal.TryParse(text, Globalization.NumberStyles.AllowLeadingSign Or Globalization.NumberStyles.AllowDecimalPoint, Globalization.CultureInfo.CurrentCulture, value)
+    End Function
+
+    ''' <summary>
+    ''' A ratio box holds "a:b", both sides numbers above 0 (as "1:1").
+    ''' </summary>
     Private Sub Check_Ratios(sender As Object, e As EventArgs)
+        Dim sides() As String = CStr(sender.Text).Split(":"c)
+        Dim a, b As Decimal
+        Dim isRatio As Boolean = sides.Length = 2 AndAlso isNumber(sides(0), a) AndAlso isNumber(sides(1), b) AndAlso a > 0 AndAlso b > 0
+        setErrorProvider(ErrorProvider1, sender, If(isRatio, "", "Invalid ratio" & vbCrLf & "Ratio format is primary:secondary, both above 0 (e.g. 1:1)"))
     End Sub
-    ' TODO: issue 4
+
+    ''' <summary>
+    ''' The four major-dip levels and their durations agree: each level set (not OFF) is below the
+    ''' level set before it, and its duration is above 0. Joined to the eight boxes and to the
+    ''' page's Leave, so the sender may be either.
+    ''' </summary>
     Private Sub majorDipFields(sender As Object, e As EventArgs)
+        Dim first As Integer = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Major_Dip_Threshold_Level_1_in_Percent")
+        Dim previous As Decimal = Decimal.MaxValue
+        Dim level, duration As Decimal
+        majordipFlag = 0
+        For i = first To first + 6 Step 2
+            Dim levelBox As TextBox = numericTextBox(i).myBox
+            Dim durationBox As TextBox = numericTextBox(i + 1).myBox
+            ' A box whose own limits refuse it already shows that error and is left out.
+            Dim isSet As Boolean = levelBox.Enabled AndAlso levelBox.Text <> numericTextBox(i).word AndAlso limitError(numericTextBox(i)) = "" AndAlso isNumber(levelBox.Text, level)
+            markMajorDip(levelBox, isSet AndAlso level >= previous, dipLevelMsg)
+            markMajorDip(durationBox, isSet AndAlso limitError(numericTextBox(i + 1)) = "" AndAlso isNumber(durationBox.Text, duration) AndAlso duration <= 0, dipDurationMsg)
+            If isSet Then previous = level
+        Next
     End Sub
-    ' TODO: issue 4
+
+    Private Sub markMajorDip(box As TextBox, isWrong As Boolean, msg As String)
+        If isWrong Then
+            setErrorProvider(ErrorProvider1, box, msg)
+            majordipFlag = 1
+        ElseIf ErrorProvider1.GetError(box) = msg Then
+            setErrorProvider(ErrorProvider1, box, "")
+        End If
+    End Sub
+
     Private Sub checkPorts(sender As Object, e As EventArgs)
+        Dim port As Integer
+        Dim isPort As Boolean = Integer.TryParse(sender.Text, Globalization.NumberStyles.None, Nothing, port) AndAlso port >= 1 AndAlso port <= 65535
+        setErrorProvider(ErrorProvider1, sender, If(isPort, "", "Invalid port" & vbCrLf & "A port is a whole number from 1 to 65535"))
     End Sub
-    ' TODO: issue 4
+
+    ''' <summary>
+    ''' An e-mail box is empty or holds a plain address; an event summary recipient also re-runs
+    ''' the summary's need of a To recipient while the summary is on.
+    ''' </summary>
     Private Sub checkEmails(sender As Object, e As EventArgs)
+        Dim isEmail As Boolean = sender.Text = "" OrElse System.Text.RegularExpressions.Regex.IsMatch(sender.Text, "^[^@\s]+@[A-Za-z0-9-]+(\.[A-Za-z0-9-]+)+$")
+        setErrorProvider(ErrorProvider1, sender, If(isEmail, "", "Invalid e-mail address" & vbCrLf & "(e.g. name@example.com)"))
+        If Enable_Event_Summary_Email.Checked AndAlso Array.IndexOf(emails, sender) >= 27 Then
+            verifyEmailBlanks(27, 29, 30, 35, emails(27))
+        End If
     End Sub
-    ' TODO: issue 4
-    Private Sub checkURLs(sender As Object, e As EventArgs)
-    End Sub
-    ' TODO: issue 4
-    Private Sub checkPasswords(sender As Object, e As EventArgs)
-    End Sub
-    ' TODO: issue 4
-    Private Sub checkEmptyText(sender As Object, e As EventArgs)
-    End Sub
-    ' TODO: issue 4
-    Private Sub checkSameText(sender As Object, e As EventArgs)
-    End Sub
-    ' TODO: issue 4
+
+    ''' <summary>
+    ''' With the event summary on: box shows an error while every To recipient (emails firstTo to
+    ''' lastTo) is blank, saying so when only copies (firstCopy to lastCopy) are filled.
+    ''' </summary>
     Private Sub verifyEmailBlanks(ByVal firstTo As Integer, ByVal lastTo As Integer, ByVal firstCopy As Integer, ByVal lastCopy As Integer, ByVal box As TextBox)
+        Dim noTo As Boolean = emails.Skip(firstTo).Take(lastTo - firstTo + 1).All(Function(b) b.Text.Trim() = "")
+        Dim hasCopy As Boolean = emails.Skip(firstCopy).Take(lastCopy - firstCopy + 1).Any(Function(b) b.Text.Trim() <> "")
+        If noTo Then
+            setErrorProvider(ErrorProvider1, box, blankToMsg & If(hasCopy, vbCrLf & "CC and BCC alone are not enough", ""))
+        ElseIf ErrorProvider1.GetError(box).StartsWith(blankToMsg) Then
+            setErrorProvider(ErrorProvider1, box, "")
+        End If
     End Sub
-    ' TODO: issue 4
+
+    ''' <summary>
+    ''' A server box is empty or holds a host name, an IPv4 address or an http(s) URL.
+    ''' </summary>
+    Private Sub checkURLs(sender As Object, e As EventArgs)
+        Dim url As String = sender.Text
+        Dim uri As Uri = Nothing
+        If Uri.TryCreate(url, UriKind.Absolute, uri) AndAlso (uri.Scheme = "http" OrElse uri.Scheme = "https") Then url = uri.Host
+        setErrorProvider(ErrorProvider1, sender, If(url = "" OrElse isHost(url), "", "Invalid address" & vbCrLf & "Enter a host name, an IP address or an http(s) URL"))
+    End Sub
+
+    Private Function isHost(host As String) As Boolean
+        If System.Text.RegularExpressions.Regex.IsMatch(host, "^[0-9.]+$") Then Return isIPv4(host)
+        Return System.Text.RegularExpressions.Regex.IsMatch(host, "^[A-Za-z0-9]([A-Za-z0-9-]*[A-Za-z0-9])?(\.[A-Za-z0-9]([A-Za-z0-9-]*[A-Za-z0-9])?)*$")
+    End Function
+
+    Private Function isIPv4(address As String) As Boolean
+        Dim parts() As String = address.Split("."c)
+        Return parts.Length = 4 AndAlso parts.All(Function(p) System.Text.RegularExpressions.Regex.IsMatch(p, "^[0-9]{1,3}$") AndAlso CInt(p) <= 255)
+    End Function
+
+    ''' <summary>
+    ''' A password: at most 32 characters, no spaces and none of = \ ` ". A disabled one holds no
+    ''' error.
+    ''' </summary>
+    Private Sub checkPasswords(sender As Object, e As EventArgs)
+        Dim isPassword As Boolean = Not sender.Enabled OrElse (sender.Text.Length <= 32 AndAlso Not System.Text.RegularExpressions.Regex.IsMatch(sender.Text, "[\s=\\`""]"))
+        setErrorProvider(ErrorProvider1, sender, If(isPassword, "", "Invalid password" & vbCrLf & "At most 32 characters, without spaces or = \ ` """))
+    End Sub
+
+    Private Sub checkEmptyText(sender As Object, e As EventArgs)
+        setErrorProvider(ErrorProvider1, sender, If(sender.Text.Trim() = "", "This field cannot be empty", ""))
+    End Sub
+
+    ''' <summary>
+    ''' The two probes' serial numbers differ when both are set.
+    ''' </summary>
+    Private Sub checkSameText(sender As Object, e As EventArgs)
+        If Probe_A_Serial_Number.Text <> "" AndAlso Probe_A_Serial_Number.Text = Probe_B_Serial_Number.Text Then
+            setErrorProvider(ErrorProvider1, sender, sameSerialMsg)
+        Else
+            For Each box As TextBox In {Probe_A_Serial_Number, Probe_B_Serial_Number}
+                If ErrorProvider1.GetError(box) = sameSerialMsg Then setErrorProvider(ErrorProvider1, box, "")
+            Next
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The fixed network settings, as NetworkResult codes: 0 fine (or not FIXED), 2 the address,
+    ''' mask or gateway empty, 3 one of them not an IPv4 address, 1 the gateway off the address's
+    ''' segment by the mask.
+    ''' </summary>
     Private Function flagIPFixed() As Integer
+        Dim fields() As String = {IP_Address.Text.Trim(), IP_Mask.Text.Trim(), IP_Gateway.Text.Trim()}
+        If IP_Address_Method.Text <> "FIXED" Then Return 0
+        If fields.Any(Function(f) f = "") Then Return 2
+        If Not fields.All(AddressOf isIPv4) Then Return 3
+        Dim mask As Long = ipValue(fields(1))
+        If (ipValue(fields(0)) And mask) <> (ipValue(fields(2)) And mask) Then Return 1
         Return 0
     End Function
 
+    Private Function ipValue(address As String) As Long
+        Return address.Split("."c).Aggregate(0L, Function(sum, part) sum * 256 + CLng(part))
+    End Function
 
 End Class
