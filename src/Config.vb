@@ -28,7 +28,7 @@ Partial Public Class Config
                 enable_disable_Obj(sender.Checked, HTTP_Admin_User_Name, HTTP_Admin_Password, lbHTTP_Admin_User_Name, lbHTTP_Admin_Password)
             Case "Web_Server_Command_Page"
                 checkAdminWebObjs()
-            Case "chkCalibration"
+            Case "chkCalibration1"
                 ' The state is read from chkCalibration1, not from sender.
                 enable_disable_Obj(chkCalibration1.Checked, I0Mod, I0SN, I0Ch, I1lb, I1Mod, I1SN, I2lb, I2Mod, I2SN, I3lb, I3Mod, I3SN, I4lb, I4Mod, I4SN, I5lb, I5Mod, I5SN, I6lb, I6Mod, I6SN, I7lb, I7Mod, I7SN, I8lb, I8Mod, I8SN)
             Case "Enable_Data_Backup"
