@@ -69,6 +69,18 @@ Partial Public Class Config
         Next
     End Sub
 
+    ''' <summary>
+    ''' Draws each node in the colours highlightLabel gives it (Mono's tree leaves a node's back
+    ''' colour unpainted).
+    ''' </summary>
+    Private Sub treeConfig_DrawNode(sender As Object, e As DrawTreeNodeEventArgs) Handles treeConfig.DrawNode
+        Dim back As Color = If(e.Node.BackColor.IsEmpty OrElse e.Node.BackColor = Color.Transparent, treeConfig.BackColor, e.Node.BackColor)
+        Using brush As New SolidBrush(back)
+            e.Graphics.FillRectangle(brush, e.Bounds)
+        End Using
+        TextRenderer.DrawText(e.Graphics, e.Node.Text, treeConfig.Font, e.Bounds, If(e.Node.ForeColor.IsEmpty, treeConfig.ForeColor, e.Node.ForeColor))
+    End Sub
+
     '/// Helpers: each sets one property of every object handed to it.
     Private Sub enable_disable_Obj(ByVal state As Boolean, ByVal ParamArray objs() As Object)
         For Each obj As Object In objs

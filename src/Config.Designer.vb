@@ -391,6 +391,7 @@ Partial Class Config
         treeConfig.Dock = DockStyle.Left
         treeConfig.Width = 230
         treeConfig.HideSelection = False
+        treeConfig.DrawMode = TreeViewDrawMode.OwnerDrawText
         For Each page As TabPage In ConfigTab.TabPages
             Dim node As TreeNode = treeConfig.Nodes.Add(page.Name, page.Text)
             For Each inner As Control In page.Controls
