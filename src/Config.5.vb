@@ -271,21 +271,23 @@ Partial Public Class Config
                 Next
             End If
             ' By this point the calibration controls are already reset and rdNorreLor3 is checked.
-            ' Answering No leaves them that way and only clears the status label, which also
-            ' disables Save in mnuFile_Click.
+            ' Answering No leaves them that way, ends the opening state and clears the status
+            ' label, which also disables Save in mnuFile_Click.
             If norrelor3 = -1 Then
                 Dim infomsg2 = New InfoMsgBox
                 infomsg2.Label1.Text = "You are about to open And edit a configuration (setup.ini)" + vbNewLine +
                              "applicable to a PQ Edge." + vbNewLine + "Do you want to continue?"
                 infomsg2.ShowDialog()
                 If infomsg2.DialogResult = DialogResult.No Then
+                    openSetup = False
                     myStatusLabel1.Text = ""
                     PleaseWait.Close()
                     Exit Sub
                 End If
             End If
 
-            ' An empty file shows a non-modal error, and the controls stay reset.
+            ' An empty file shows a non-modal error, and the controls stay reset; the opening
+            ' state ends.
             If SetupList.Count > 0 Then
 
                 ' firmwareDec starts at 3.5, so a file with no "version" line still counts as 3 or
@@ -317,6 +319,7 @@ Partial Public Class Config
                 ErrorMsg.Location = New Point(CInt(Me.Location.X + Me.Width / 2 - ErrorMsg.Width / 2), CInt(Me.Location.Y + Me.Height / 2 - ErrorMsg.Height / 2))
                 ErrorMsg.Label1.Text = "Setup File Is empty"
                 ErrorMsg.Show()
+                openSetup = False
             End If
 
             PleaseWait.Close()
