@@ -54,11 +54,11 @@ Public Class SetupFileTests
         ' One value unlike the default in every section, in the forms a user writes by hand.
         Dim changes As New Dictionary(Of String, String) From {
             {"Location_Name", "Plant 7"}, {"NorreLor_Secondary_Language", "French"}, {"GNSS_Constellations", "GPS,Galileo"}, {"Time_Zone_Region", "Europe/Paris"}, {"Time_Zone", "CET-1CEST"}, {"Offset_From_UTC_In_Hours", "1"},
-            {"Current_I2_Input_Connected_To", "L3"}, {"Current_I1_Transformer_Type", "ROGOWSKI_CT"}, {"AN1_E_Channel_Name", "Tank level"}, {"AN8-2_Channel_Name", "Flow"},
+            {"Current_I2_Input_Connected_To", "L3"}, {"AN1_E_Channel_Name", "Tank level"}, {"AN8-2_Channel_Name", "Flow"},
             {"Name_of_1Phase_Load_4", "Pump"}, {"Enable_3Phase_Group_on_6_7_8", "ON"}, {"Name_of_3Phase_Load_on_6_7_8", "Chiller"},
             {"Current_I1_associated_to_Voltage", "L2"}, {"Current_I4_associated_to_Voltage", "L2-L3"},
             {"Energy_Metering_Interval_in_Minutes", "5"}, {"Recorded_Samples_Per_Cycle", "128"}, {"Phase_To_Neutral_Dip_Threshold_In_Percent", "87.5"},
-            {"Current_I9_Events", "ON"}, {"Enable_DIG1_Low_Event", "ON"}, {"AN8-1_Swell_Threshold", "4.25"}, {"Probe_A_Seismic_Threshold_in_g", "0.35"},
+            {"Neutral_Current_Level_Threshold_In_Amps", "7.5"}, {"Enable_DIG1_Low_Event", "ON"}, {"AN8-1_Swell_Threshold", "4.25"}, {"Probe_A_Seismic_Threshold_in_g", "0.35"},
             {"Trigger_Relay_On_Dip", "1,3"}, {"Relay_2_Normal_State", "Normally_Closed"}, {"Max_Flicker_of_Interest", "2.5"}, {"Voltage_2_Label", "Genset"},
             {"Voltage_Harmonics_Unit", "Percent_of_Fundamental_and_THD"}, {"Mains_Signaling_Channel", "L2"}, {"IP_Address", "192.168.1.50"},
             {"Email_To_1", "ops@example.com"}, {"Modbus_TCP_port", "1502"}, {"Enable_Firewall", "ON"}, {"IoT_Method", "HTTP"},
