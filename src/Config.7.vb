@@ -169,7 +169,9 @@ Partial Public Class Config
                 AN4_E_Swell_Events.CheckedChanged, AN4_E_Dip_Events.CheckedChanged, AN3_E_Swell_Events.CheckedChanged,
                 AN3_E_Dip_Events.CheckedChanged, Current_I9_Events.CheckedChanged,
                 Current_I11_Events.CheckedChanged, Current_I13_Events.CheckedChanged, Current_I10_Events.CheckedChanged,
-                Current_I14_Events.CheckedChanged, Current_I12_Events.CheckedChanged, AN3_AN4_Dip_Events.SelectedIndexChanged, Major_Dip_Threshold_Settings.SelectedIndexChanged, AN3_AN4_Swell_Events.SelectedIndexChanged, AN1_AN2_Dip_Events.SelectedIndexChanged, Frequency_Events.CheckedChanged, Current_I6_Events.CheckedChanged, HF_Impulse_Recording.CheckedChanged, AN1_AN2_Swell_Events.SelectedIndexChanged, Phase_Current_Events.CheckedChanged, Neutral_Current_Events.CheckedChanged, Earth_Current_Events.CheckedChanged, Phase_To_Neutral_Events.SelectedIndexChanged, Phase_To_Phase_Events.SelectedIndexChanged, Waveshape_Change_Events.CheckedChanged
+                Current_I14_Events.CheckedChanged, Current_I12_Events.CheckedChanged, AN3_AN4_Dip_Events.SelectedIndexChanged, Major_Dip_Threshold_Settings.SelectedIndexChanged, AN3_AN4_Swell_Events.SelectedIndexChanged, AN1_AN2_Dip_Events.SelectedIndexChanged, Frequency_Events.CheckedChanged, Current_I6_Events.CheckedChanged, HF_Impulse_Recording.CheckedChanged, AN1_AN2_Swell_Events.SelectedIndexChanged, Phase_Current_Events.CheckedChanged, Neutral_Current_Events.CheckedChanged, Earth_Current_Events.CheckedChanged, Phase_To_Neutral_Events.SelectedIndexChanged, Phase_To_Phase_Events.SelectedIndexChanged, Waveshape_Change_Events.CheckedChanged,
+                Current_I7_Events.CheckedChanged, Current_I8_Events.CheckedChanged, Voltage_2_L1_Dip_Events.CheckedChanged, Voltage_2_L1_Swell_Events.CheckedChanged,
+                Voltage_2_L2_Dip_Events.CheckedChanged, Voltage_2_L2_Swell_Events.CheckedChanged, Voltage_2_L3_Dip_Events.CheckedChanged, Voltage_2_L3_Swell_Events.CheckedChanged
 
         ' Only the combo box cases can clear this; the checkbox cases pass the sender's Checked
         ' state directly.
