@@ -5,8 +5,9 @@ Partial Public Class Config
     ''' Applies the lines of a setup file to the form. Every "Section/Key" of the file goes into
     ''' setupTags first (setAssociatedCurrents reads the file's own dual voltage and power
     ''' configuration), then each key goes to its helper or to GetValue, in the file's order. An
-    ''' opened file (isOpen) gets the time zone region from its zone where it names none, and ends
-    ''' the opening state that SetCurrentCalibration began.
+    ''' opened file (isOpen) gets the time zone region from its zone where it names none, ends the
+    ''' opening state that SetCurrentCalibration began, and has its up-downs and dependent fields
+    ''' brought in step, so a file given at the start shows as File > Open shows it.
     ''' </summary>
     Private Sub ReadSetup(ByVal lines As ArrayList, ByVal isOpen As Boolean)
         Dim section As String = ""
@@ -53,7 +54,11 @@ Partial Public Class Config
 
         ' A file opened at the start gets the region as File > Open picks it.
         If isOpen AndAlso Time_Zone_Region.SelectedIndex = -1 Then setTimeZone(Time_Zone.Text, Offset_From_UTC_In_Hours.SelectedIndex)
-        If isOpen Then openSetup = False
+        If isOpen Then
+            openSetup = False
+            setNumericBoxesType(cboFirm.SelectedIndex)
+            SetObjVisibilityAfterSetup()
+        End If
     End Sub
 
     ''' <summary>
@@ -260,12 +265,51 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' After File > Open: the loads show as the file set them, whatever its order of keys (a
-    ''' single-phase load ticked and shown exactly when its name holds text, the names of unticked
-    ''' three-phase loads hidden).
+    ''' Puts each dependent field back in step with the option that governs it, once values are read
+    ''' or set to their defaults: GetValue enables every control it sets, and an option whose value
+    ''' does not change raises no event. The loads show as the file set them (a single-phase load
+    ''' ticked exactly when its name holds text). Options whose cases change other settings (dual
+    ''' voltage and power, attenuators, the model) are left to their own events.
     ''' </summary>
     Private Sub SetObjVisibilityAfterSetup()
-        DisableOrEnableObjectsByTag(Enable_1Phase_Group_1)
+        Dim currentGroups() As GroupBox = {GroupBox53, GroupBox54, GroupBox55, GroupBox56, GroupBox58, GroupBox57, GroupBox7, GroupBox11, GroupBox9, GroupBox5, GroupBox10, GroupBox6}
+        ' Each group box's first control is its channel's events box.
+        Dim currentEvents As IEnumerable(Of Control) = currentGroups.Select(Function(group) group.Controls(0))
+        Dim options As New List(Of Control) From {Require_HTTP_Authorization, Require_HTTP_Admin_Authorization, Web_Server_Command_Page, chkCalibration1, Enable_Data_Backup,
+            Enable_DIG1_Events, Enable_NTP, Enable_SNTP, SNMPD_Polling, Mains_Signaling_Events, Enable_Event_Summary_Email, Enable_Modbus, Enable_NTP_Server, SynchrophasorMode,
+            Enable_C37_Datastream, Enable_Data_Transfer_to_Database_Server, Enable_BACnet, Enable_DNP3, Record_Current_TDD, Enable_Display_Passcode, Enable_AN8DASHi_Module,
+            rdNorreLorVFD, Enable_FTP_Push, IoT_Method, Enable_1Phase_Group_1}
+        For n As Integer = 1 To 8
+            options.Add(Controls.Find("Enable_AN8DASH" & n & "_Recording", True)(0))
+            options.Add(Controls.Find("Enable_AN8DASH" & n & "_Events", True)(0))
+        Next
+        For Each opt As Control In options.Concat(currentEvents)
+            DisableOrEnableObjectsByTag(opt)
+        Next
+        For Each group As GroupBox In currentGroups
+            For Each box As Control In group.Controls
+                If box.Name.StartsWith("Over_") OrElse box.Name.StartsWith("Under_") OrElse box.Name.StartsWith("Inrush_") Then currentEventThresholds(box, EventArgs.Empty)
+            Next
+        Next
+        For Each trigger As Control In currentEvents.Concat({Enable_DIG1_Events, AN1_E_Dip_Events, AN1_E_Swell_Events, AN2_E_Dip_Events, AN2_E_Swell_Events, AN3_E_Dip_Events,
+            AN3_E_Swell_Events, AN4_E_Dip_Events, AN4_E_Swell_Events, AN1_AN2_Dip_Events, AN1_AN2_Swell_Events, AN3_AN4_Dip_Events, AN3_AN4_Swell_Events, Major_Dip_Threshold_Settings,
+            Frequency_Events, HF_Impulse_Recording, Phase_To_Neutral_Events, Waveshape_Change_Events, Voltage_2_L1_Dip_Events, Voltage_2_L1_Swell_Events,
+            Voltage_2_L2_Dip_Events, Voltage_2_L2_Swell_Events, Voltage_2_L3_Dip_Events, Voltage_2_L3_Swell_Events})
+            checkRelays(trigger, EventArgs.Empty)
+        Next
+        For Each parameter As ComboBox In {RM8_P1_R01_Parameter, RM8_P1_R02_Parameter, RM8_P1_R03_Parameter, RM8_P1_R04_Parameter, RM8_P1_R05_Parameter, RM8_P1_R06_Parameter, RM8_P1_R07_Parameter, RM8_P1_R08_Parameter}
+            relayModuleParameter(parameter, EventArgs.Empty)
+        Next
+        For Each type As ComboBox In {Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type,
+            Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
+            Current_Transformer_Type_SelectedIndexChanged(type, EventArgs.Empty)
+        Next
+        AN1_and_AN2_Measurement_Mode_SelectedIndexChanged(AN1_and_AN2_Measurement_Mode, EventArgs.Empty)
+        Waveform_Snapshot_Interval_In_Hours_SelectedIndexChanged(Waveform_Snapshot_Interval_In_Hours, EventArgs.Empty)
+        Email_Commands_CheckedChanged(Email_Commands, EventArgs.Empty)
+        chkRequire_FTP_Security_CheckedChanged(chkRequire_FTP_Security, EventArgs.Empty)
+        driveScan(DS_Comm, EventArgs.Empty)
+        checkSNMPObjs()
     End Sub
 
     ''' <summary>

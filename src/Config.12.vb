@@ -159,7 +159,7 @@ Partial Public Class Config
         Dim ratios() As TextBox = {Current_Transformer_Ratio, Neutral_Current_Transformer_Ratio, Earth_Current_Transformer_Ratio, Current_I6_Transformer_Ratio, Current_I7_Transformer_Ratio, Current_I8_Transformer_Ratio,
             Current_I9_Transformer_Ratio, Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio}
         Dim idx As Integer = Math.Max(Array.IndexOf(types, sender), Array.IndexOf(models, sender))
-        Dim isCT As Boolean = CStr(types(idx).SelectedItem).StartsWith("CT")
+        Dim isCT As Boolean = types(idx).Text.StartsWith("CT")
         models(idx).Enabled = isCT
         ' I6 to I14 (idx 3 and up) are among the ratios the rdNorreLorVFD case disables.
         ratios(idx).Enabled = isCT AndAlso models(idx).SelectedIndex <= 0 AndAlso Not (idx >= 3 AndAlso rdNorreLorVFD.Checked)

@@ -89,7 +89,8 @@ Partial Public Class Config
 
     ''' <summary>
     ''' Resets the voltage page: wye at 120 V (208 V between phases, as DefDualV's voltage 2),
-    ''' 60 Hz, ratio 1:1, unity gains, recording and flicker off.
+    ''' 60 Hz, ratio 1:1, unity gains, both channel sets recorded, the other recordings and flicker
+    ''' off.
     ''' </summary>
     Private Sub DefACV()
         Power_Configuration.SelectedIndex = 0
@@ -98,8 +99,8 @@ Partial Public Class Config
         ' 60Hz goes with a 120 V mains, as the flicker lamp's first entry does.
         Nominal_Frequency.SelectedIndex = 1
         Potential_Transformer_Ratio.Text = "1:1"
-        Record_Phase_To_Neutral_Channels.SelectedIndex = 0
-        Record_Phase_To_Phase_Channels.SelectedIndex = 0
+        Record_Phase_To_Neutral_Channels.SelectedIndex = 1
+        Record_Phase_To_Phase_Channels.SelectedIndex = 1
         Record_10_Second_Frequency.Checked = False
         Record_Voltage_Unbalance.Checked = False
         Unbalance_Calculation_Method.SelectedIndex = 0
@@ -115,12 +116,12 @@ Partial Public Class Config
 
     ''' <summary>
     ''' Resets the currents I1-I8 page. Each current is connected to its own input (I1 to "I1 (1,2)",
-    ''' the fifth entry, and so on); every other list takes its first entry, ratios 1:1, gains 1,
-    ''' labels and calibration serial numbers blank, module calibration off.
+    ''' the fifth entry, and so on); I1 to I5 are recorded; every other list takes its first entry,
+    ''' ratios 1:1, gains 1, labels and calibration serial numbers blank, module calibration off.
     ''' </summary>
     Private Sub DefACC()
         Dim inputs() As ComboBox = {Current_I1_Input_Connected_To, Current_I2_Input_Connected_To, Current_I3_Input_Connected_To, Current_I4_Input_Connected_To, Current_I5_Input_Connected_To, Current_I6_Input_Connected_To, Current_I7_Input_Connected_To, Current_I8_Input_Connected_To}
-        Dim firstEntry() As ComboBox = {Current_Range, Secondary_Current_Range, Record_Current_I1_I2_I3_Channel, Record_Current_I4_Channel, Record_Current_I5_Channel, Record_Current_I6_Channel, Record_Current_I7_Channel, Record_Current_I8_Channel, DCCurrSensor, DCCurrSensor34,
+        Dim firstEntry() As ComboBox = {Current_Range, Secondary_Current_Range, Record_Current_I6_Channel, Record_Current_I7_Channel, Record_Current_I8_Channel, DCCurrSensor, DCCurrSensor34,
                                         Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type,
                                         Current_I1_Range, Current_I4_Range, Current_I5_Range, Current_I6_Range, Current_I7_Range, Current_I8_Range, CT_TypeA, CT_TypeB, CT_TypeC, CT_TypeD, CT_TypeE, CT_TypeF,
                                         I1Mod, I2Mod, I3Mod, I4Mod, I5Mod, I6Mod, I7Mod, I8Mod, I1Ch, I2Ch, I3Ch, I4Ch, I5Ch, I6Ch, I7Ch, I8Ch}
@@ -147,6 +148,10 @@ Partial Public Class Config
         For k As Integer = 0 To UBound(blanks)
             blanks(k).Text = ""
         Next
+        ' I1 to I5 are recorded, as the voltages are.
+        Record_Current_I1_I2_I3_Channel.SelectedIndex = 1
+        Record_Current_I4_Channel.SelectedIndex = 1
+        Record_Current_I5_Channel.SelectedIndex = 1
         TDD_Available_Current_In_Amps.Text = "0"
         I6_Current_Gain_Calibration_Factor.Text = "1"
         I7_Current_Gain_Calibration_Factor.Text = "1"
@@ -252,12 +257,12 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' Resets the report generator: off, first template, no coverage requirement.
+    ''' Resets the report generator: off, first template, 95 % coverage required.
     ''' </summary>
     Private Sub DefRepGen()
         Enable_Report_Generator.Checked = False
         Report_Template.SelectedIndex = 0
-        Report_Coverage_Percentage_Requirement.Value = 0
+        Report_Coverage_Percentage_Requirement.Value = 95
     End Sub
 
     ''' <summary>

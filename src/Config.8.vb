@@ -38,7 +38,10 @@ Partial Public Class Config
         cboFirm.SelectedIndex = If(NorreLorMode Mod 2 = 0, 6, 3)
         rdNorreLor3.Checked = True
         rdHighAccuracy.Checked = True
+        ' A new setup starts from the values of the built-in template, then each page's defaults.
+        ReadSetup(SelectSetup(cboFirm.SelectedIndex, True, False), False)
         btnDefault_Click(btnDefault, EventArgs.Empty)
+        SetObjVisibilityAfterSetup()
         treeConfig.SelectedNode = treeConfig.Nodes(0)
     End Sub
 

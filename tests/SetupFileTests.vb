@@ -54,7 +54,7 @@ Public Class SetupFileTests
         ' One value unlike the default in every section, in the forms a user writes by hand.
         Dim changes As New Dictionary(Of String, String) From {
             {"Location_Name", "Plant 7"}, {"NorreLor_Secondary_Language", "French"}, {"GNSS_Constellations", "GPS,Galileo"}, {"Time_Zone_Region", "Europe/Paris"}, {"Time_Zone", "CET-1CEST"}, {"Offset_From_UTC_In_Hours", "1"},
-            {"Current_I2_Input_Connected_To", "L3"}, {"AN1_E_Channel_Name", "Tank level"}, {"AN8-2_Channel_Name", "Flow"},
+            {"Current_I2_Input_Connected_To", "I3"}, {"AN1_E_Channel_Name", "Tank level"}, {"AN8-2_Channel_Name", "Flow"},
             {"Name_of_1Phase_Load_4", "Pump"}, {"Enable_3Phase_Group_on_6_7_8", "ON"}, {"Name_of_3Phase_Load_on_6_7_8", "Chiller"},
             {"Current_I1_associated_to_Voltage", "L2"}, {"Current_I4_associated_to_Voltage", "L2-L3"},
             {"Energy_Metering_Interval_in_Minutes", "5"}, {"Recorded_Samples_Per_Cycle", "128"}, {"Phase_To_Neutral_Dip_Threshold_In_Percent", "87.5"},
@@ -73,7 +73,7 @@ Public Class SetupFileTests
                 ' Each value shows on its page.
                 Assert.AreEqual("Plant 7", form.Location_Name.Text)
                 Assert.AreEqual(6, form.Time_Zone_Region.SelectedIndex)
-                Assert.AreEqual("L3 (19)", form.Current_I2_Input_Connected_To.Text)
+                Assert.AreEqual("I3 (5,6)", form.Current_I2_Input_Connected_To.Text)
                 Assert.IsTrue(form.I1L2.Checked)
                 Assert.IsTrue(form.I4I2.Checked)
                 Assert.IsTrue(form.Enable_3Phase_Group_on_6_7_8.Checked)
