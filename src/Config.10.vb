@@ -283,6 +283,10 @@ Partial Public Class Config
             options.Add(Controls.Find("Enable_AN8DASH" & n & "_Recording", True)(0))
             options.Add(Controls.Find("Enable_AN8DASH" & n & "_Events", True)(0))
         Next
+        ' Each three-phase group holds or gives back its channels before the single-phase rule.
+        For Each group As CheckBox In enable_3PhGroups
+            Buttons_CheckedChanged(group, EventArgs.Empty)
+        Next
         For Each opt As Control In options.Concat(currentEvents)
             DisableOrEnableObjectsByTag(opt)
         Next

@@ -7,7 +7,7 @@ Partial Public Class Config
     ''' <summary>
     ''' Every option that DisableOrEnableObjectsByTag knows by name hands itself over to it, but for
     ''' Enable_1Phase_Group_1: a group button goes to Buttons_CheckedChanged, and its case, which
-    ''' unticks every group whose name is empty, is the loads page's sync (loadGroups_Load).
+    ''' unticks every group whose name is empty, is the loads page's sync (SetObjVisibilityAfterSetup).
     ''' </summary>
     Private Sub dependentOption_Changed(sender As Object, e As EventArgs) _
         Handles Require_HTTP_Authorization.CheckedChanged, Require_HTTP_Admin_Authorization.CheckedChanged, Web_Server_Command_Page.CheckedChanged, chkCalibration1.CheckedChanged,
@@ -80,17 +80,6 @@ Partial Public Class Config
                 End If
             Next
         End If
-    End Sub
-
-    ''' <summary>
-    ''' The loads page starts in step with its rules: each three-phase group holds or gives back its
-    ''' channels, and each single-phase group is ticked exactly when its name holds text.
-    ''' </summary>
-    Private Sub loadGroups_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        For Each group As CheckBox In enable_3PhGroups
-            Buttons_CheckedChanged(group, e)
-        Next
-        DisableOrEnableObjectsByTag(Enable_1Phase_Group_1)
     End Sub
 
     ''' <summary>

@@ -14,25 +14,6 @@ Public Class FieldCheckTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>
-    ''' The texts of the message boxes that action opens, answered OK through TestSupport.Answering,
-    ''' which sees only their titles and buttons under Mono (its MessageBox draws the text).
-    ''' </summary>
-    Private Shared Function MessagesOf(action As Action) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim timer As New Timer With {.Interval = 20}
-        AddHandler timer.Tick, Sub()
-                                   For Each open As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal)
-                                       Dim field = open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                       If field IsNot Nothing AndAlso Not texts.Contains(field.GetValue(open)) Then texts.Add(field.GetValue(open))
-                                   Next
-                               End Sub
-        timer.Start()
-        TestSupport.Answering(DialogResult.OK, action)
-        timer.Dispose()
-        Return texts
-    End Function
-
     Private Shared Function ErrorOf(form As PelteMex.Config, box As Control) As String
         Return form.ErrorProvider1.GetError(box)
     End Function
@@ -187,7 +168,7 @@ Public Class FieldCheckTests
                 form.IP_Address.Text = item.Item1
                 form.IP_Mask.Text = item.Item2
                 Assert.IsTrue(form.IP_Address.Focus())
-                Dim seen = MessagesOf(Sub()
+                Dim seen = TestSupport.Answering(DialogResult.OK, Sub()
                                           form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeTime")
                                           Application.DoEvents()
                                       End Sub)
@@ -226,9 +207,10 @@ Public Class FieldCheckTests
             TypeAndLeave(form, "pgeTrend", form.Min_Volts_of_Interest_in_Percent_of_Nominal, "9x")
             form.myStatusLabel1.Text = "Editing " & path
             form.mSave.Enabled = True
-            Dim seen = MessagesOf(Sub() form.mSave.PerformClick())
+            Dim seen = TestSupport.Answering(DialogResult.OK, Sub() form.mSave.PerformClick())
             ' The page is named by its Text.
-            Assert.AreEqual({"Please fix entries In " & form.pgeTrend.Text & " section"}, seen)
+            Assert.AreEqual(1, seen.Count)
+            StringAssert.StartsWith("Please fix entries In " & form.pgeTrend.Text & " section", seen(0))
             Assert.AreEqual("pgeTrend", form.treeConfig.SelectedNode.Name)
             Assert.IsFalse(IO.File.Exists(path))
         End Using

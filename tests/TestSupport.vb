@@ -23,7 +23,9 @@ Public Module TestSupport
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If open.Modal Then
-                                           seen.Add(String.Join(" ", open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & open.Text)
+                                           ' Mono's message box draws its text, which it keeps in a field.
+                                           Dim text = open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           seen.Add(If(text?.GetValue(open), "") & " " & String.Join(" ", open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & open.Text)
                                            open.DialogResult = result
                                        End If
                                    Next
