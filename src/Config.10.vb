@@ -283,6 +283,14 @@ Partial Public Class Config
             options.Add(Controls.Find("Enable_AN8DASH" & n & "_Recording", True)(0))
             options.Add(Controls.Find("Enable_AN8DASH" & n & "_Events", True)(0))
         Next
+        ' The dual-voltage page and its labels follow its option; its case, which also moves other
+        ' settings, runs only when the option changes.
+        For Each ctrl As Control In pgeDStream.Controls
+            If Not ctrl.Name.Contains("Dual_Voltage_Mode") Then ctrl.Enabled = Dual_Voltage_Mode.Checked
+        Next
+        visible_invisible_Obj(Dual_Voltage_Mode.Checked, pnDualPower1, lbSource1, lbSource2, lbDual, lbHarmonicDualWarning, Trigger_Relay_On_Voltage_2_L1_Dip, Trigger_Relay_On_Voltage_2_L1_Swell,
+            Trigger_Relay_On_Voltage_2_L2_Dip, Trigger_Relay_On_Voltage_2_L2_Swell, Trigger_Relay_On_Voltage_2_L3_Dip, Trigger_Relay_On_Voltage_2_L3_Swell, lbTrigger_Relay_On_Voltage_2_L1_Dip,
+            lbTrigger_Relay_On_Voltage_2_L1_Swell, lbTrigger_Relay_On_Voltage_2_L2_Dip, lbTrigger_Relay_On_Voltage_2_L2_Swell, lbTrigger_Relay_On_Voltage_2_L3_Dip, lbTrigger_Relay_On_Voltage_2_L3_Swell)
         ' Each three-phase group holds or gives back its channels before the single-phase rule.
         For Each group As CheckBox In enable_3PhGroups
             Buttons_CheckedChanged(group, EventArgs.Empty)

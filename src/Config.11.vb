@@ -54,7 +54,8 @@ Partial Public Class Config
         Enable_Circuit_4_2_Phase_Configuration.CheckedChanged, Enable_Circuit_4_2_Phase_Configuration.EnabledChanged
 
         Dim circuits() As CheckBox = {Enable_Circuit_1_2_Phase_Configuration, Enable_Circuit_2_2_Phase_Configuration, Enable_Circuit_3_2_Phase_Configuration, Enable_Circuit_4_2_Phase_Configuration}
-        If sender.Checked AndAlso Not sender.Enabled Then
+        ' A button disabled with its whole window (a dialog open) keeps its tick.
+        If sender.Checked AndAlso Not sender.Enabled AndAlso sender.Parent.Enabled Then
             ' Raises CheckedChanged again, which hides the name.
             sender.Checked = False
             Exit Sub
