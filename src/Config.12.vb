@@ -60,8 +60,9 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' A setting shown on two pages (X, and X2 on the VFD page) keeps both copies equal, whichever
-    ''' is typed in. The copy is set only when it differs, so its own TextChanged ends the exchange.
+    ''' A setting shown on two pages (X, and X2 on the VFD page; the network settings there too)
+    ''' keeps both copies equal, whichever is changed. The copy is set only when it differs, so its
+    ''' own event ends the exchange.
     ''' </summary>
     Private Sub Two_Page_Setting_TextChanged(sender As Object, e As EventArgs) _
         Handles AN1_E_Channel_Name.TextChanged, AN2_E_Channel_Name.TextChanged, AN3_E_Channel_Name.TextChanged,
@@ -75,18 +76,26 @@ Partial Public Class Config
                 Current_Transformer_Ratio2.TextChanged, Current_I6_Transformer_Ratio2.TextChanged, Current_I7_Transformer_Ratio2.TextChanged,
                 Current_I8_Transformer_Ratio2.TextChanged, Current_I9_Transformer_Ratio2.TextChanged, Current_I10_Transformer_Ratio2.TextChanged,
                 Current_I11_Transformer_Ratio2.TextChanged, Current_I12_Transformer_Ratio2.TextChanged, Current_I13_Transformer_Ratio2.TextChanged,
-                Current_I14_Transformer_Ratio2.TextChanged
+                Current_I14_Transformer_Ratio2.TextChanged,
+                IP_Address_Method.SelectedIndexChanged, IP_Address.TextChanged, IP_Mask.TextChanged, IP_Gateway.TextChanged, IP_DNS1.TextChanged, IP_DNS2.TextChanged,
+                IP_Address_Method2.SelectedIndexChanged, IP_Address2.TextChanged, IP_Mask2.TextChanged, IP_Gateway2.TextChanged, IP_DNS12.TextChanged, IP_DNS22.TextChanged
 
         ' Parallel: each entry of firstCopy is shown again at the same index of secondCopy.
-        Dim firstCopy() As TextBox = {AN1_E_Channel_Name, AN2_E_Channel_Name, AN3_E_Channel_Name, AN1_E_Channel_Ratio, AN2_E_Channel_Ratio, AN3_E_Channel_Ratio,
+        Dim firstCopy() As Control = {AN1_E_Channel_Name, AN2_E_Channel_Name, AN3_E_Channel_Name, AN1_E_Channel_Ratio, AN2_E_Channel_Ratio, AN3_E_Channel_Ratio,
             Current_Transformer_Ratio, Current_I6_Transformer_Ratio, Current_I7_Transformer_Ratio, Current_I8_Transformer_Ratio, Current_I9_Transformer_Ratio,
-            Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio}
-        Dim secondCopy() As TextBox = {AN1_E_Channel_Name2, AN2_E_Channel_Name2, AN3_E_Channel_Name2, AN1_E_Channel_Ratio2, AN2_E_Channel_Ratio2, AN3_E_Channel_Ratio2,
+            Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio,
+            IP_Address_Method, IP_Address, IP_Mask, IP_Gateway, IP_DNS1, IP_DNS2}
+        Dim secondCopy() As Control = {AN1_E_Channel_Name2, AN2_E_Channel_Name2, AN3_E_Channel_Name2, AN1_E_Channel_Ratio2, AN2_E_Channel_Ratio2, AN3_E_Channel_Ratio2,
             Current_Transformer_Ratio2, Current_I6_Transformer_Ratio2, Current_I7_Transformer_Ratio2, Current_I8_Transformer_Ratio2, Current_I9_Transformer_Ratio2,
-            Current_I10_Transformer_Ratio2, Current_I11_Transformer_Ratio2, Current_I12_Transformer_Ratio2, Current_I13_Transformer_Ratio2, Current_I14_Transformer_Ratio2}
+            Current_I10_Transformer_Ratio2, Current_I11_Transformer_Ratio2, Current_I12_Transformer_Ratio2, Current_I13_Transformer_Ratio2, Current_I14_Transformer_Ratio2,
+            IP_Address_Method2, IP_Address2, IP_Mask2, IP_Gateway2, IP_DNS12, IP_DNS22}
         Dim idx As Integer = Array.IndexOf(firstCopy, sender)
-        Dim other As TextBox = If(idx >= 0, secondCopy(idx), firstCopy(Array.IndexOf(secondCopy, sender)))
-        If other.Text <> sender.Text Then other.Text = sender.Text
+        Dim other As Object = If(idx >= 0, secondCopy(idx), firstCopy(Array.IndexOf(secondCopy, sender)))
+        If TypeOf sender Is ComboBox Then
+            If other.SelectedIndex <> sender.SelectedIndex Then other.SelectedIndex = sender.SelectedIndex
+        ElseIf other.Text <> sender.Text Then
+            other.Text = sender.Text
+        End If
     End Sub
 
     ''' <summary>

@@ -2,25 +2,6 @@ Partial Public Class Config
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The network settings shown on the communications page and again on the VFD page are one
-    ''' setting: a change to either copy is made to the other.
-    ''' </summary>
-    Private Sub networkCopies(sender As Object, e As EventArgs) _
-        Handles IP_Address_Method.SelectedIndexChanged, IP_Address.TextChanged, IP_Mask.TextChanged, IP_Gateway.TextChanged, IP_DNS1.TextChanged, IP_DNS2.TextChanged,
-                IP_Address_Method2.SelectedIndexChanged, IP_Address2.TextChanged, IP_Mask2.TextChanged, IP_Gateway2.TextChanged, IP_DNS12.TextChanged, IP_DNS22.TextChanged
-        Dim first() As Control = {IP_Address_Method, IP_Address, IP_Mask, IP_Gateway, IP_DNS1, IP_DNS2}
-        Dim second() As Control = {IP_Address_Method2, IP_Address2, IP_Mask2, IP_Gateway2, IP_DNS12, IP_DNS22}
-        Dim idx As Integer = Array.IndexOf(first, sender)
-        Dim other As Object = If(idx = -1, first(Array.IndexOf(second, sender)), second(idx))
-        ' Setting the value the other copy already holds raises no event, so this stops there.
-        If TypeOf sender Is ComboBox Then
-            other.SelectedIndex = sender.SelectedIndex
-        Else
-            other.Text = sender.Text
-        End If
-    End Sub
-
-    ''' <summary>
     ''' The second copy is checked as the first is (flagIPFixed); an invalid address is flagged on
     ''' the second copy's address box.
     ''' </summary>
