@@ -272,9 +272,8 @@ Partial Public Class Config
     ''' voltage and power, attenuators, the model) are left to their own events.
     ''' </summary>
     Private Sub SetObjVisibilityAfterSetup()
-        Dim currentGroups() As GroupBox = {GroupBox53, GroupBox54, GroupBox55, GroupBox56, GroupBox58, GroupBox57, GroupBox7, GroupBox11, GroupBox9, GroupBox5, GroupBox10, GroupBox6}
-        ' Each group box's first control is its channel's events box.
-        Dim currentEvents As IEnumerable(Of Control) = currentGroups.Select(Function(group) group.Controls(0))
+        Dim currentEvents() As Control = {Phase_Current_Events, Neutral_Current_Events, Earth_Current_Events, Current_I6_Events, Current_I7_Events, Current_I8_Events,
+            Current_I9_Events, Current_I10_Events, Current_I11_Events, Current_I12_Events, Current_I13_Events, Current_I14_Events}
         Dim options As New List(Of Control) From {Require_HTTP_Authorization, Require_HTTP_Admin_Authorization, Web_Server_Command_Page, chkCalibration1, Enable_Data_Backup,
             Enable_DIG1_Events, Enable_NTP, Enable_SNTP, SNMPD_Polling, Mains_Signaling_Events, Enable_Event_Summary_Email, Enable_Modbus, Enable_NTP_Server, SynchrophasorMode,
             Enable_C37_Datastream, Enable_Data_Transfer_to_Database_Server, Enable_BACnet, Enable_DNP3, Record_Current_TDD, Enable_Display_Passcode, Enable_AN8DASHi_Module,
@@ -298,11 +297,6 @@ Partial Public Class Config
         For Each opt As Control In options.Concat(currentEvents)
             DisableOrEnableObjectsByTag(opt)
         Next
-        For Each group As GroupBox In currentGroups
-            For Each box As Control In group.Controls
-                If box.Name.StartsWith("Over_") OrElse box.Name.StartsWith("Under_") OrElse box.Name.StartsWith("Inrush_") Then currentEventThresholds(box, EventArgs.Empty)
-            Next
-        Next
         For Each trigger As Control In currentEvents.Concat({Enable_DIG1_Events, AN1_E_Dip_Events, AN1_E_Swell_Events, AN2_E_Dip_Events, AN2_E_Swell_Events, AN3_E_Dip_Events,
             AN3_E_Swell_Events, AN4_E_Dip_Events, AN4_E_Swell_Events, AN1_AN2_Dip_Events, AN1_AN2_Swell_Events, AN3_AN4_Dip_Events, AN3_AN4_Swell_Events, Major_Dip_Threshold_Settings,
             Frequency_Events, HF_Impulse_Recording, Phase_To_Neutral_Events, Waveshape_Change_Events, Voltage_2_L1_Dip_Events, Voltage_2_L1_Swell_Events,
@@ -316,6 +310,7 @@ Partial Public Class Config
             Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
             Current_Transformer_Type_SelectedIndexChanged(type, EventArgs.Empty)
         Next
+        Set_Device_ID_As_Serial_CheckedChanged(Set_Device_ID_As_Serial, EventArgs.Empty)
         AN1_and_AN2_Measurement_Mode_SelectedIndexChanged(AN1_and_AN2_Measurement_Mode, EventArgs.Empty)
         Waveform_Snapshot_Interval_In_Hours_SelectedIndexChanged(Waveform_Snapshot_Interval_In_Hours, EventArgs.Empty)
         Email_Commands_CheckedChanged(Email_Commands, EventArgs.Empty)

@@ -130,6 +130,13 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
+    ''' While the device takes its serial number as its ID, the ID is not edited here.
+    ''' </summary>
+    Private Sub Set_Device_ID_As_Serial_CheckedChanged(sender As Object, e As EventArgs) Handles Set_Device_ID_As_Serial.CheckedChanged
+        enable_disable_Obj(Not Set_Device_ID_As_Serial.Checked, NorreLor_ID, lbNorreLor_ID)
+    End Sub
+
+    ''' <summary>
     ''' A VAT2 model connects to the current inputs: its connections on I1-I2 and I3-I4 are offered
     ''' with a model chosen while dual voltage is on; with none they are cleared.
     ''' </summary>

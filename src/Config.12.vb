@@ -114,21 +114,15 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' In dual voltage, DV1Range and DV2Range follow the current ranges as the Dual_Voltage_Mode
-    ''' case pairs them: at Current_Range index 2 from the I1 and I4 ranges, otherwise both from
-    ''' Current_Range.
+    ''' In dual voltage, DV1Range follows Current_Range and DV2Range Secondary_Current_Range; at
+    ''' index 2 (per channel) each takes its channel's own range, I1's and I4's.
     ''' </summary>
     Private Sub Current_Range_SelectedIndexChanged(sender As Object, e As EventArgs) _
-        Handles Current_Range.SelectedIndexChanged, Current_I1_Range.SelectedIndexChanged, Current_I4_Range.SelectedIndexChanged
+        Handles Current_Range.SelectedIndexChanged, Secondary_Current_Range.SelectedIndexChanged, Current_I1_Range.SelectedIndexChanged, Current_I4_Range.SelectedIndexChanged
 
         If Not Dual_Voltage_Mode.Checked Then Exit Sub
-        If Current_Range.SelectedIndex = 2 Then
-            DV1Range.SelectedIndex = Current_I1_Range.SelectedIndex
-            DV2Range.SelectedIndex = Current_I4_Range.SelectedIndex
-        Else
-            DV1Range.SelectedIndex = Current_Range.SelectedIndex
-            DV2Range.SelectedIndex = DV1Range.SelectedIndex
-        End If
+        DV1Range.SelectedIndex = If(Current_Range.SelectedIndex = 2, Current_I1_Range.SelectedIndex, Current_Range.SelectedIndex)
+        DV2Range.SelectedIndex = If(Secondary_Current_Range.SelectedIndex = 2, Current_I4_Range.SelectedIndex, Secondary_Current_Range.SelectedIndex)
     End Sub
 
     ''' <summary>

@@ -82,7 +82,12 @@ Partial Public Class Config
     Private Sub tabPages_Leave(sender As Object, e As EventArgs) Handles pgeGenInfo.Leave, pgeACV.Leave, pgeACC.Leave, pgeAuxIn.Leave, pgeTrigVolt.Leave, pgeTrigCur.Leave, pgeTrigAux.Leave, pgeEnv1.Leave, pgeTrend.Leave, pgeComm.Leave, pgeEmailOut.Leave, pgeModSnmp.Leave, pgeAdC.Leave, pgeSecurity.Leave, pgeAddTrigCur.Leave, pgeDStream.Leave, pgeMains.Leave, pgeEmailS.Leave, pgeEmailIn.Leave, pgeIOT.Leave
         ' ConfigTab_Selecting reads this flag to refuse the next tab change while the page still
         ' has errors.
+        ' Mono's tab control raises its page's Leave again as it leaves itself: one check a move.
+        Static pageLeft As Object
+        If sender Is pageLeft Then Exit Sub
+        pageLeft = sender
         tabLeaveFlag = getLeaveFlag(sender)
+        BeginInvoke(Sub() If pageLeft Is sender Then pageLeft = Nothing)
     End Sub
 
     Private Function getLeaveFlag(sender As Object) As Boolean

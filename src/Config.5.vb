@@ -497,6 +497,8 @@ Partial Public Class Config
             PrintPreviewDialog1.Document.DefaultPageSettings.Landscape = True
         End If
         PrintPreviewDialog1.ShowDialog()
+        ' Mono's preview leaves its preview controller on the document, and Print would print into it.
+        PrintDocument1.PrintController = New StandardPrintController
     End Sub
 
     Private Sub PrintDocument1_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)

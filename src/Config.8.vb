@@ -67,6 +67,12 @@ Partial Public Class Config
             If child.Visible Then
                 Dim place As New Point(offset.X + child.Left, offset.Y + child.Top)
                 child.DrawToBitmap(bitMap, New Rectangle(place, child.Size))
+                ' Mono's DrawToBitmap leaves a combo box's text out.
+                If TypeOf child Is ComboBox Then
+                    Using g As Graphics = Graphics.FromImage(bitMap)
+                        TextRenderer.DrawText(g, child.Text, child.Font, New Rectangle(place.X + 3, place.Y, child.Width - 20, child.Height), child.ForeColor, TextFormatFlags.VerticalCenter)
+                    End Using
+                End If
                 drawChildren(child, bitMap, place)
             End If
         Next

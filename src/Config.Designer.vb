@@ -287,6 +287,7 @@ Partial Class Config
     Friend WithEvents pgeMains As System.Windows.Forms.TabPage
     Friend WithEvents pgeEmailS As System.Windows.Forms.TabPage
     Friend WithEvents pgeEmailIn As System.Windows.Forms.TabPage
+    Friend WithEvents pnVAT2 As System.Windows.Forms.Panel
     Friend WithEvents AN8DASH1_Ratio As System.Windows.Forms.TextBox
     Friend WithEvents AN8DASH2_Ratio As System.Windows.Forms.TextBox
     Friend WithEvents AN8DASH3_Ratio As System.Windows.Forms.TextBox

@@ -440,6 +440,10 @@ Partial Public Class Config
                         If sender.checked AndAlso idx >= 3 Then aRecChannel(idx).SelectedItem = "ON"  'TAG0014
                     End If
                 Next
+                ' Each threshold follows its own Over, Under or Inrush box.
+                For Each box As Control In aGBox(idx).Controls
+                    If box.Name Like "Over_*" OrElse box.Name Like "Under_*" OrElse box.Name Like "Inrush_*" Then currentEventThresholds(box, EventArgs.Empty)
+                Next
 
             Case "Enable_FTP_Push"
                 enable_disable_Obj(sender.Checked, FTP_Push_Server, FTP_Push_User_Name, FTP_Push_Password, lbFTP_Push_Server, lbFTP_Push_User_Name, lbFTP_Push_Password)

@@ -48,7 +48,9 @@ Public Class EventOptionTests
     <Test>
     Public Sub OverUnderAndInrushBoxesEnableTheirThresholds()
         Using form = TestSupport.NewWindow()
-            form.Current_I7_Events.Checked = True
+            For Each channel As CheckBox In {form.Current_I7_Events, form.Earth_Current_Events, form.Current_I12_Events}
+                channel.Checked = True
+            Next
             Dim cases As New Dictionary(Of CheckBox, Control()) From {
                 {form.Over_I7_Events, {form.Current_I7_Level_Threshold_In_Amps, form.Current_I7_Level_Hysteresis_In_Amps}},
                 {form.Under_Earth_Events, {form.Earth_Current_Low_Threshold_In_Amps}},
@@ -60,6 +62,20 @@ Public Class EventOptionTests
                 item.Key.Checked = True
                 Assert.IsTrue(item.Value.All(Function(c) c.Enabled), item.Key.Name)
             Next
+        End Using
+    End Sub
+
+    <Test>
+    Public Sub TickingAChannelsEventsAgainEnablesOnlyTheThresholdsOfItsTickedBoxes()
+        Using form = TestSupport.NewWindow()
+            form.Phase_Current_Events.Checked = True
+            form.Over_Phase_Events.Checked = True
+            form.Under_Phase_Events.Checked = False
+            form.Inrush_Phase_Events.Checked = False
+            form.Phase_Current_Events.Checked = False
+            form.Phase_Current_Events.Checked = True
+            Assert.IsTrue(form.Phase_Current_Level_Threshold_In_Amps.Enabled)
+            Assert.IsFalse(form.Phase_Current_Low_Threshold_In_Amps.Enabled OrElse form.Phase_Current_Inrush_Threshold_In_Amps.Enabled OrElse form.Phase_Current_Inrush_Threshold_In_Cycles.Enabled)
         End Using
     End Sub
 

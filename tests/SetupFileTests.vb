@@ -121,6 +121,17 @@ Public Class SetupFileTests
     End Sub
 
     <Test>
+    Public Sub EachCurrentChannelOffersItsEventBoxesAsTheFileSetsItsEvents()
+        Dim path As String = MakeFile("Setup6a.ini", New Dictionary(Of String, String) From {{"Phase_Current_Events", "ON"}, {"Over_Phase_Events", "OFF"}, {"Earth_Current_Events", "OFF"}})
+        Using form = TestSupport.NewWindow()
+            form.OpenFile(path, "")
+            Assert.IsFalse(form.Over_Earth_Events.Enabled OrElse form.Inrush_Earth_Events.Enabled OrElse form.Trigger_Relay_On_Earth_Current.Enabled)
+            Assert.IsTrue(form.Under_Phase_Events.Enabled AndAlso form.Phase_Current_Low_Threshold_In_Amps.Enabled)
+            Assert.IsFalse(form.Phase_Current_Level_Threshold_In_Amps.Enabled)
+        End Using
+    End Sub
+
+    <Test>
     Public Sub APQEdgeFileOpensOnlyOnYesAndAnEmptyFileShowsTheError()
         Dim edge As String = MakeFile("Setup6a.ini", New Dictionary(Of String, String) From {{"Location_Name", "Edge site"}}, "; PQ Edge setup, firmware version 3.5")
         Using form = TestSupport.NewWindow()
