@@ -306,8 +306,7 @@ Partial Public Class Config
         For Each parameter As ComboBox In {RM8_P1_R01_Parameter, RM8_P1_R02_Parameter, RM8_P1_R03_Parameter, RM8_P1_R04_Parameter, RM8_P1_R05_Parameter, RM8_P1_R06_Parameter, RM8_P1_R07_Parameter, RM8_P1_R08_Parameter}
             relayModuleParameter(parameter, EventArgs.Empty)
         Next
-        For Each type As ComboBox In {Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type,
-            Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
+        For Each type As ComboBox In transformerTypes
             Current_Transformer_Type_SelectedIndexChanged(type, EventArgs.Empty)
         Next
         Set_Device_ID_As_Serial_CheckedChanged(Set_Device_ID_As_Serial, EventArgs.Empty)

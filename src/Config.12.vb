@@ -8,6 +8,12 @@ Partial Public Class Config
     Private joiningCalibration As Boolean
 
     ''' <summary>
+    ''' The transformer types, one per channel that has one: I1 (the I1-I3 set), I4 (neutral), I5
+    ''' (earth), I6 to I14.
+    ''' </summary>
+    Private transformerTypes() As ComboBox
+
+    ''' <summary>
     ''' AN1 to AN3 units, as Analog_4_Channel_Unit_SelectedIndexChanged does for AN4: the trend
     ''' labels follow the converted unit, and a pair's labels show only while both channels of the
     ''' pair resolve to one unit.
@@ -154,15 +160,12 @@ Partial Public Class Config
                 CT_TypeF.SelectedIndexChanged, CT_Type9.SelectedIndexChanged, CT_Type10.SelectedIndexChanged, CT_Type11.SelectedIndexChanged, CT_Type12.SelectedIndexChanged,
                 CT_Type13.SelectedIndexChanged, CT_Type14.SelectedIndexChanged
 
-        ' Parallel, one entry per channel with a transformer type: I1 (the I1-I3 set), I4 (neutral),
-        ' I5 (earth), I6 to I14. CT_TypeA to CT_TypeF belong to the six types of the I1-I8 page.
-        Dim types() As ComboBox = {Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type,
-            Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
+        ' Parallel with transformerTypes. CT_TypeA to CT_TypeF belong to the six types of the I1-I8 page.
         Dim models() As ComboBox = {CT_TypeA, CT_TypeB, CT_TypeC, CT_TypeD, CT_TypeE, CT_TypeF, CT_Type9, CT_Type10, CT_Type11, CT_Type12, CT_Type13, CT_Type14}
         Dim ratios() As TextBox = {Current_Transformer_Ratio, Neutral_Current_Transformer_Ratio, Earth_Current_Transformer_Ratio, Current_I6_Transformer_Ratio, Current_I7_Transformer_Ratio, Current_I8_Transformer_Ratio,
             Current_I9_Transformer_Ratio, Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio}
-        Dim idx As Integer = Math.Max(Array.IndexOf(types, sender), Array.IndexOf(models, sender))
-        Dim isCT As Boolean = types(idx).Text.StartsWith("CT")
+        Dim idx As Integer = Math.Max(Array.IndexOf(transformerTypes, sender), Array.IndexOf(models, sender))
+        Dim isCT As Boolean = transformerTypes(idx).Text.StartsWith("CT")
         models(idx).Enabled = isCT
         ' I6 to I14 (idx 3 and up) are among the ratios the rdNorreLorVFD case disables.
         ratios(idx).Enabled = isCT AndAlso models(idx).SelectedIndex <= 0 AndAlso Not (idx >= 3 AndAlso rdNorreLorVFD.Checked)
@@ -184,8 +187,6 @@ Partial Public Class Config
         Dim inputs() As ComboBox = {Current_I1_Input_Connected_To, Current_I2_Input_Connected_To, Current_I3_Input_Connected_To, Current_I4_Input_Connected_To, Current_I5_Input_Connected_To,
             Current_I6_Input_Connected_To, Current_I7_Input_Connected_To, Current_I8_Input_Connected_To, Current_I9_Input_Connected_To, Current_I10_Input_Connected_To,
             Current_I11_Input_Connected_To, Current_I12_Input_Connected_To, Current_I13_Input_Connected_To, Current_I14_Input_Connected_To}
-        Dim types() As ComboBox = {Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type,
-            Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
         Dim k As Integer = Array.IndexOf(inputs, sender)
         ' I1 to I3 (k 0 to 2) share type 0; I4 to I14 have their own from type 1 on.
         Dim first As Integer = If(k <= 2, 0, k)
@@ -195,7 +196,7 @@ Partial Public Class Config
             ' The voltage terminals are the first four items, before "I1 (1,2)".
             If inputs(j).SelectedIndex >= 0 AndAlso inputs(j).SelectedIndex < 4 Then onVoltage = True
         Next
-        Dim type As ComboBox = types(Math.Max(0, k - 2))
+        Dim type As ComboBox = transformerTypes(Math.Max(0, k - 2))
         If onVoltage Then type.SelectedItem = "CTV"
         type.Enabled = Not onVoltage
     End Sub

@@ -51,7 +51,8 @@ Partial Public Class Config
     ''' <summary>
     ''' DriveScan: the model chosen is the model written; its CT ratio goes to the I6-I14
     ''' transformer ratios and its PT/AN ratio to the AN1-AN3 ratios (the fields the VFD model
-    ''' governs from this page); Ethernet (index 0) needs the network settings, serial does not.
+    ''' governs from this page, whose copies there Two_Page_Setting_TextChanged keeps equal); Ethernet
+    ''' (index 0) needs the network settings, serial does not.
     ''' </summary>
     Private Sub driveScan(sender As Object, e As EventArgs) Handles DS_model.SelectedIndexChanged, DS_CT_ratio.SelectedIndexChanged, DS_PT_AN_ratio.SelectedIndexChanged, DS_Comm.SelectedIndexChanged
         Dim ratios() As TextBox = {}
@@ -59,10 +60,9 @@ Partial Public Class Config
             Case "DS_model"
                 DriveScan_Model.Text = DS_model.Text
             Case "DS_CT_ratio"
-                ratios = {Current_I6_Transformer_Ratio, Current_I7_Transformer_Ratio, Current_I8_Transformer_Ratio, Current_I9_Transformer_Ratio, Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio,
-                          Current_I6_Transformer_Ratio2, Current_I7_Transformer_Ratio2, Current_I8_Transformer_Ratio2, Current_I9_Transformer_Ratio2, Current_I10_Transformer_Ratio2, Current_I11_Transformer_Ratio2, Current_I12_Transformer_Ratio2, Current_I13_Transformer_Ratio2, Current_I14_Transformer_Ratio2}
+                ratios = {Current_I6_Transformer_Ratio, Current_I7_Transformer_Ratio, Current_I8_Transformer_Ratio, Current_I9_Transformer_Ratio, Current_I10_Transformer_Ratio, Current_I11_Transformer_Ratio, Current_I12_Transformer_Ratio, Current_I13_Transformer_Ratio, Current_I14_Transformer_Ratio}
             Case "DS_PT_AN_ratio"
-                ratios = {AN1_E_Channel_Ratio, AN2_E_Channel_Ratio, AN3_E_Channel_Ratio, AN1_E_Channel_Ratio2, AN2_E_Channel_Ratio2, AN3_E_Channel_Ratio2}
+                ratios = {AN1_E_Channel_Ratio, AN2_E_Channel_Ratio, AN3_E_Channel_Ratio}
             Case "DS_Comm"
                 enable_disable_Obj(DS_Comm.SelectedIndex = 0, IP_Address_Method2, IP_Address2, IP_Mask2, IP_Gateway2, IP_DNS12, IP_DNS22, lbIP_Address_Method2, lbIP_Address2, lbIP_Mask2, lbIP_Gateway2, lbIP_DNS12, lbIP_DNS22)
         End Select

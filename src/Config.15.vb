@@ -11,7 +11,6 @@ Partial Public Class Config
         DefACV()
         DefACC()
         DefAN8()
-        DefPower()
         DefEngetup(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, False)
         DefEvSnap()
         DefVoltT()
@@ -139,9 +138,7 @@ Partial Public Class Config
         For k As Integer = 0 To UBound(firstEntry)
             firstEntry(k).SelectedIndex = 0
         Next
-        For k As Integer = 0 To UBound(inverts)
-            inverts(k).Checked = False
-        Next
+        check_unchecked_Obj(False, inverts)
         For k As Integer = 0 To UBound(ratios)
             ratios(k).Text = "1:1"
         Next

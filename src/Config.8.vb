@@ -29,6 +29,7 @@ Partial Public Class Config
         Next
         SNTbox = {I1SN, I2SN, I3SN, I4SN, I5SN, I6SN, I7SN, I8SN}
         moduleCbox = {I1Mod, I2Mod, I3Mod, I4Mod, I5Mod, I6Mod, I7Mod, I8Mod}
+        transformerTypes = {Current_I1_Transformer_Type, Current_I4_Transformer_Type, Current_I5_Transformer_Type, Current_I6_Transformer_Type, Current_I7_Transformer_Type, Current_I8_Transformer_Type, Current_I9_Transformer_Type, Current_I10_Transformer_Type, Current_I11_Transformer_Type, Current_I12_Transformer_Type, Current_I13_Transformer_Type, Current_I14_Transformer_Type}
         setFieldLists()
         setSetupSections()
         addFieldVerification()
