@@ -175,7 +175,8 @@ Public Class FieldCheckTests
                 If item.Item3 = "" Then
                     Assert.AreEqual("pgeTime", form.ConfigTab.SelectedTab.Name)
                 Else
-                    Assert.IsTrue(seen.Any(Function(s) s.Contains(item.Item3)), item.Item3 & ": " & String.Join("|", seen))
+                    Assert.AreEqual(1, seen.Count, item.Item3 & ": " & String.Join("|", seen))
+                    StringAssert.Contains(item.Item3, seen(0))
                     Assert.AreEqual("pgeComm", form.ConfigTab.SelectedTab.Name)
                 End If
             Next

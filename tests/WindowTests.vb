@@ -56,24 +56,4 @@ Public Class WindowTests
         End Using
     End Sub
 
-    <Test>
-    Public Sub APageWithAnErrorShowsOneMessageALeaveAndIsKeptUntilMended()
-        Using form = NewWindow()
-            form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeComm")
-            form.IP_Address_Method.SelectedItem = "FIXED"
-            form.IP_Address.Text = "192.168.1.10"
-            form.IP_Mask.Text = "255.255.255.0"
-            form.IP_Gateway.Text = "10.0.1.1"
-            form.IP_Gateway.Focus()
-            Assert.AreEqual(1, TestSupport.Answering(DialogResult.OK, Sub() form.treeConfig.Focus()).Count)
-            Application.DoEvents()
-            TestSupport.Answering(DialogResult.OK, Sub() form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeTrend"))
-            Assert.AreSame(form.pgeComm, form.ConfigTab.SelectedTab)
-            Application.DoEvents()
-            form.IP_Gateway.Text = "192.168.1.1"
-            form.treeConfig.SelectedNode = form.treeConfig.Nodes("pgeTrend")
-            Assert.AreSame(form.pgeTrend, form.ConfigTab.SelectedTab)
-        End Using
-    End Sub
-
 End Class
