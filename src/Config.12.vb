@@ -19,9 +19,10 @@ Partial Public Class Config
     ''' pair resolve to one unit.
     ''' </summary>
     Private Sub Analog_Channel_Unit_TextChanged(sender As Object, e As EventArgs) _
-        Handles AN1_E_Channel_Unit.TextChanged, AN2_E_Channel_Unit.TextChanged, AN3_E_Channel_Unit.TextChanged
+        Handles AN1_E_Channel_Unit.TextChanged, AN2_E_Channel_Unit.TextChanged, AN3_E_Channel_Unit.TextChanged,
+                AN1_E_Channel_Unit.LostFocus, AN2_E_Channel_Unit.LostFocus, AN3_E_Channel_Unit.LostFocus
 
-        If sender.Items.IndexOf(sender.Text) = -1 Then sender.Items.Add(sender.Text)
+        If Not sender.Focused AndAlso sender.Items.IndexOf(sender.Text) = -1 Then sender.Items.Add(sender.Text)
 
         Select Case sender.name
             Case "AN1_E_Channel_Unit"

@@ -74,7 +74,7 @@ Partial Public Class Config
 
                 ' This must run after the move loop because it reads the channel selector's new
                 ' position.
-                gbPowerEnergy.Size = New System.Drawing.Point(gbPowerEnergy.Size.Width, KYZ_Relay_Wh_Channel_Select.Location.Y + KYZ_Relay_Wh_Channel_Select.Size.Height + gbMarginTop + shiftHt)
+                gbPowerEnergy.Size = New System.Drawing.Point(gbPowerEnergy.Size.Width, KYZ_Relay_Wh_Channel_Select.Location.Y + KYZ_Relay_Wh_Channel_Select.Size.Height + gbMarginTop)
             End If
         End If
     End Sub

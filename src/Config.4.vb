@@ -459,7 +459,7 @@ Partial Public Class Config
 
                                         Next
                                     ElseIf tab.TabPages(i).Controls.Item(sub_control).Enabled = False AndAlso tab.TabPages(i).Controls.Item(sub_control).Name = Key Then
-                                        ConfigTab.TabPages(tabItem).Controls.Item(h).Text = Value
+                                        tab.TabPages(i).Controls.Item(sub_control).Text = Value
                                         Exit Sub
                                     Else
                                     End If
@@ -501,7 +501,9 @@ Partial Public Class Config
 
             End If
         Catch ex As Exception
-
+            ' A value the form cannot take (a word where an up-down needs a number) is named; the
+            ' other settings are still read.
+            Windows.Forms.MessageBox.Show("The setting " & Section & "/" & Key & "=" & Value & " was not applied." & vbCrLf & ex.Message, My.Application.Info.Title & " " & My.Application.Info.Version.ToString(), MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
 
     End Sub

@@ -93,12 +93,12 @@ Partial Public Class Config
         MyDesktop = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         MyDocuments = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
 
-        If OpenFileDialog1.InitialDirectory = Nothing Then
+        If OpenFileDialog1.InitialDirectory = Nothing OrElse myStatusLabel1.Text = "" Then
             OpenFileDialog1.InitialDirectory = MyDocuments
         Else
-            ' Later opens start from the path shown in the status label, with the "Editing "
-            ' prefix removed.
-            OpenFileDialog1.InitialDirectory = Replace(myStatusLabel1.Text, "Editing ", "")
+            ' Later opens start in the folder of the path shown in the status label, with the
+            ' "Editing " prefix removed.
+            OpenFileDialog1.InitialDirectory = System.IO.Path.GetDirectoryName(Replace(myStatusLabel1.Text, "Editing ", ""))
         End If
 
         OpenFileDialog1.Title = "Select a File Setup.ini"
@@ -416,9 +416,6 @@ Partial Public Class Config
                     DefEngetup(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, True)
                 End If
 
-                ' The target file is truncated when the writer opens, before the template is
-                ' chosen and filled in.
-                Dim objReader As New System.IO.StreamWriter(filename)
                 setupArray.Clear()
                 SetupList.Clear()
 
@@ -437,6 +434,9 @@ Partial Public Class Config
 
 
                 WriteSetup(setupArray, SetupList)
+                ' The target file is truncated when the writer opens, once the template is chosen
+                ' and filled in.
+                Dim objReader As New System.IO.StreamWriter(filename)
                 ' Two comment lines come first: the application name with its version, and the
                 ' local save time in short general format.
                 objReader.WriteLine("; ------ " & My.Application.Info.AssemblyName & String.Format(" {0}", My.Application.Info.Version.ToString()))

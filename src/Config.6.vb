@@ -355,9 +355,9 @@ Partial Public Class Config
         ' The DIG1 low threshold 0.2 is below the high threshold 0.7, and the hysteresis is 0.1.
         Enable_DIG1_Events.Checked = False
         DIG1_Normal_State.SelectedIndex = 0
-        DIG1_Low_Threshold.Text = "0.2"
-        DIG1_High_Threshold.Text = "0.7"
-        DIG1_Event_Hysteresis.Text = "0.1"
+        DIG1_Low_Threshold.Text = Functions.changeDecimalPoint("0.2", decpoint)
+        DIG1_High_Threshold.Text = Functions.changeDecimalPoint("0.7", decpoint)
+        DIG1_Event_Hysteresis.Text = Functions.changeDecimalPoint("0.1", decpoint)
 
         openSetup = False
     End Sub

@@ -3,11 +3,11 @@ Partial Public Class Config
     Inherits Form
 
 
-    Private Sub Analog_4_Channel_Unit_SelectedIndexChanged(sender As Object, e As EventArgs) Handles AN4_E_Channel_Unit.TextChanged
+    Private Sub Analog_4_Channel_Unit_SelectedIndexChanged(sender As Object, e As EventArgs) Handles AN4_E_Channel_Unit.TextChanged, AN4_E_Channel_Unit.LostFocus
 
-        ' Free text typed into the unit box is added to the list so it can be selected again
-        ' later.
-        If AN4_E_Channel_Unit.Items.IndexOf(AN4_E_Channel_Unit.Text) = -1 Then AN4_E_Channel_Unit.Items.Add(AN4_E_Channel_Unit.Text)
+        ' Free text typed into the unit box is added to the list, once the box is left, so it can
+        ' be selected again later.
+        If Not AN4_E_Channel_Unit.Focused AndAlso AN4_E_Channel_Unit.Items.IndexOf(AN4_E_Channel_Unit.Text) = -1 Then AN4_E_Channel_Unit.Items.Add(AN4_E_Channel_Unit.Text)
 
         ' Every AN4 unit label follows the converted unit, so dip, swell and hysteresis fields all
         ' show the same text.

@@ -104,11 +104,11 @@ Partial Public Class Config
                     DVRange.SelectedIndex = Current_Range.SelectedIndex
                     Current_Range.SelectedIndex = 2
                     Secondary_Current_Range.SelectedIndex = 2
-                    If Current_Range.SelectedIndex = 2 Then
+                    If DVRange.SelectedIndex = 2 Then
                         DV1Range.SelectedIndex = Current_I1_Range.SelectedIndex
                         DV2Range.SelectedIndex = Current_I4_Range.SelectedIndex
                     Else
-                        DV1Range.SelectedIndex = Current_Range.SelectedIndex
+                        DV1Range.SelectedIndex = DVRange.SelectedIndex
                         DV2Range.SelectedIndex = DV1Range.SelectedIndex
                     End If
                     DVRatio.Text = Current_Transformer_Ratio.Text

@@ -55,7 +55,7 @@ Public Class DependentOptionTests
             Assert.IsFalse(form.DVRange.Enabled)
             Assert.AreEqual(1, form.DVRange.SelectedIndex, "the range before dual voltage")
             Assert.AreEqual(2, form.Current_Range.SelectedIndex)
-            Assert.AreEqual(3, form.DV1Range.SelectedIndex)
+            Assert.AreEqual(1, form.DV1Range.SelectedIndex, "the range before dual voltage")
             Assert.AreEqual("L1", form.Label81.Text)
             Assert.AreEqual("L1'", form.Label233.Text)
             Assert.AreEqual("Grid", form.Name_of_3Phase_Load_on_6_7_8.Text)

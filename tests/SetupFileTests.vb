@@ -132,7 +132,7 @@ Public Class SetupFileTests
     End Sub
 
     <Test>
-    Public Sub APQEdgeFileOpensOnlyOnYesAndAnEmptyFileShowsTheError()
+    Public Sub APQEdgeFileOpensOnlyOnYesAndAnEmptyFileOrAValueTheFormCannotTakeShowsTheError()
         Dim edge As String = MakeFile("Setup6a.ini", New Dictionary(Of String, String) From {{"Location_Name", "Edge site"}}, "; PQ Edge setup, firmware version 3.5")
         Using form = TestSupport.NewWindow()
             form.Location_Name.Text = "Before"
@@ -148,6 +148,12 @@ Public Class SetupFileTests
             Dim shown = Application.OpenForms.OfType(Of PelteMex.ErrorMsg).Single()
             Assert.AreEqual("Setup File Is empty", shown.Label1.Text)
             shown.Close()
+
+            ' A word where an up-down needs a number is named.
+            Dim wrong As String = MakeFile("Setup6a.ini", New Dictionary(Of String, String) From {{"Snapshot_Trigger_Hour", "noon"}})
+            Dim told = TestSupport.Answering(DialogResult.OK, Sub() form.OpenFile(wrong, ""))
+            Assert.AreEqual(1, told.Count)
+            StringAssert.Contains("Snapshot_Trigger_Hour=noon", told(0))
         End Using
     End Sub
 
