@@ -14,7 +14,7 @@ Partial Public Class Config
     Private transformerTypes() As ComboBox
 
     ''' <summary>
-    ''' AN1 to AN3 units, as Analog_4_Channel_Unit_SelectedIndexChanged does for AN4: the trend
+    ''' AN1 to AN3 units, as Analog_4_Channel_Unit_TextChanged does for AN4: the trend
     ''' labels follow the converted unit, and a pair's labels show only while both channels of the
     ''' pair resolve to one unit.
     ''' </summary>
@@ -242,16 +242,16 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' A module serial has the probe serials' form (ENV_Probes_Serial_Number_TextChanged): "E"
+    ''' A module serial has the probe serials' form (ENV_Probes_Serial_Number_Leave): "E"
     ''' followed by 7 digits. An empty serial is allowed, and hidden fields are never flagged.
     ''' </summary>
     Private Sub Calibration_SN_Leave(sender As Object, e As EventArgs) _
         Handles I1SN.Leave, I2SN.Leave, I3SN.Leave, I4SN.Leave, I5SN.Leave, I6SN.Leave, I7SN.Leave, I8SN.Leave
 
-        Dim invalidChar As String = """"
+        Dim quoteMark As String = """"
         setErrorProvider(ErrorProvider1, sender, "")
         If Not checkSerial(sender, 8, "E") And sender.text.length > 0 And sender.visible = True Then
-            setErrorProvider(ErrorProvider1, sender, "Invalid Serial Number" + vbCrLf + "Serial number format is " + invalidChar + "E" + invalidChar + " followed by 7 digits, (e.g. E3001234)")
+            setErrorProvider(ErrorProvider1, sender, "Invalid Serial Number" + vbCrLf + "Serial number format is " + quoteMark + "E" + quoteMark + " followed by 7 digits, (e.g. E3001234)")
         End If
     End Sub
 

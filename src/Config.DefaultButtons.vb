@@ -11,7 +11,7 @@ Partial Public Class Config
         DefACV()
         DefACC()
         DefAN8()
-        DefEngetup(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, False)
+        DefEnergy(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, False)
         DefEvSnap()
         DefVoltT()
         DefCurrentT()
@@ -62,7 +62,7 @@ Partial Public Class Config
             Case "btnHarmonics"
                 DefHarm()
             Case "DefEnergySetup"
-                DefEngetup(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, False)
+                DefEnergy(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, False)
             Case "btnDefACV"
                 DefACV()
             Case "btnDefACC"

@@ -197,7 +197,7 @@ Partial Public Class Config
     ''' off, level 1, hysteresis 0.5, inrush 10000 and inrush cycles 1.
     ''' </summary>
     Private Sub DefCurrentT()
-        Dim scArr() As TextBox = {Phase_Current_Low_Threshold_In_Amps, Neutral_Current_Low_Threshold_In_Amps, Earth_Current_Low_Threshold_In_Amps, Current_I6_Low_Threshold_In_Amps, Current_I7_Low_Threshold_In_Amps, Current_I8_Low_Threshold_In_Amps, Current_I9_Low_Threshold_In_Amps, Current_I10_Low_Threshold_In_Amps, Current_I11_Low_Threshold_In_Amps, Current_I12_Low_Threshold_In_Amps, Current_I13_Low_Threshold_In_Amps, Current_I14_Low_Threshold_In_Amps}
+        Dim lowThresholdBoxes() As TextBox = {Phase_Current_Low_Threshold_In_Amps, Neutral_Current_Low_Threshold_In_Amps, Earth_Current_Low_Threshold_In_Amps, Current_I6_Low_Threshold_In_Amps, Current_I7_Low_Threshold_In_Amps, Current_I8_Low_Threshold_In_Amps, Current_I9_Low_Threshold_In_Amps, Current_I10_Low_Threshold_In_Amps, Current_I11_Low_Threshold_In_Amps, Current_I12_Low_Threshold_In_Amps, Current_I13_Low_Threshold_In_Amps, Current_I14_Low_Threshold_In_Amps}
         Dim cbArr() As CheckBox = {Over_Phase_Events, Under_Phase_Events, Inrush_Phase_Events, Over_I6_Events, Under_I6_Events, Inrush_I6_Events, Over_I7_Events, Under_I7_Events, Inrush_I7_Events, Over_I8_Events, Under_I8_Events, Inrush_I8_Events, Over_Phase_Events, Under_Phase_Events, Inrush_Phase_Events, Over_I6_Events, Under_I6_Events, Inrush_I6_Events, Over_I7_Events, Under_I7_Events, Inrush_I7_Events, Over_I8_Events, Under_I8_Events, Inrush_I8_Events}
 
         ' Begin Setup Def Values
@@ -246,10 +246,10 @@ Partial Public Class Config
             cbArr(k).Checked = True
         Next
 
-        ' This runs last, so every box in scArr ends as "0" even if an earlier line in this method
+        ' This runs last, so every box in lowThresholdBoxes ends as "0" even if an earlier line in this method
         ' wrote to it.
-        For k As Integer = 0 To UBound(scArr)
-            scArr(k).Text = "0"
+        For k As Integer = 0 To UBound(lowThresholdBoxes)
+            lowThresholdBoxes(k).Text = "0"
         Next
 
         openSetup = False
@@ -258,7 +258,6 @@ Partial Public Class Config
     ''' Resets current thresholds for I9 to I14, using the same per-channel defaults as DefCurrentT.
     ''' </summary>
     Private Sub DefAddCurT()
-        Dim scArr() As TextBox = {Current_I9_Low_Threshold_In_Amps, Current_I10_Low_Threshold_In_Amps, Current_I11_Low_Threshold_In_Amps, Current_I12_Low_Threshold_In_Amps, Current_I13_Low_Threshold_In_Amps, Current_I14_Low_Threshold_In_Amps}
         Dim cbArr() As CheckBox = {Over_I9_Events, Under_I9_Events, Inrush_I9_Events, Over_I10_Events, Under_I10_Events, Inrush_I10_Events, Over_I11_Events, Under_I11_Events, Inrush_I11_Events, Over_I12_Events, Under_I12_Events, Inrush_I12_Events, Over_I13_Events, Under_I13_Events, Inrush_I13_Events, Over_I14_Events, Under_I14_Events, Inrush_I14_Events}
 
         ' Begin Setup Def Values

@@ -273,10 +273,10 @@ Partial Public Class Config
     ''' </summary>
     Private Sub showIOTTags(ByVal method As Integer)
         visible_invisible_Obj(method > 0, IoT_Server, lbIoT_Server, IoT_Port, lbIoT_Port)
-        visible_invisible_Obj(method = 2, IOT_Endpoint, lbIOT_Endpoint, IoT_Authentication_Method, lbIoT_Authentication_Method, IoT_Authentication_Address, lbIoT_Authentication_Address)
-        visible_invisible_Obj(method = 1 OrElse method = 3, Enable_GE_IOT_Relay)
+        visible_invisible_Obj(method = HTTP, IOT_Endpoint, lbIOT_Endpoint, IoT_Authentication_Method, lbIoT_Authentication_Method, IoT_Authentication_Address, lbIoT_Authentication_Address)
+        visible_invisible_Obj(method = MQTT OrElse method = 3, Enable_GE_IOT_Relay)
         visible_invisible_Obj(method = 3, chkIOT)
-        If method <> 1 AndAlso method <> 3 Then Enable_GE_IOT_Relay.Checked = False
+        If method <> MQTT AndAlso method <> 3 Then Enable_GE_IOT_Relay.Checked = False
         If method <> 3 Then chkIOT.Checked = False
     End Sub
 

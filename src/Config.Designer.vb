@@ -3015,12 +3015,12 @@ Partial Class Config
         Dim members As New Dictionary(Of String, Object)
         Me.SuspendLayout()
         For Each field As Reflection.FieldInfo In GetType(Config).GetFields(flags)
-            Dim member As Runtime.CompilerServices.AccessedThroughPropertyAttribute = Attribute.GetCustomAttribute(field, GetType(Runtime.CompilerServices.AccessedThroughPropertyAttribute))
-            If member IsNot Nothing Then
+            Dim accessor As Runtime.CompilerServices.AccessedThroughPropertyAttribute = Attribute.GetCustomAttribute(field, GetType(Runtime.CompilerServices.AccessedThroughPropertyAttribute))
+            If accessor IsNot Nothing Then
                 Dim item As Object = Activator.CreateInstance(field.FieldType)
-                GetType(Config).GetProperty(member.PropertyName, flags).SetValue(Me, item, Nothing)
-                If TypeOf item Is Control OrElse TypeOf item Is ToolStripItem Then item.Name = member.PropertyName
-                members(member.PropertyName) = item
+                GetType(Config).GetProperty(accessor.PropertyName, flags).SetValue(Me, item, Nothing)
+                If TypeOf item Is Control OrElse TypeOf item Is ToolStripItem Then item.Name = accessor.PropertyName
+                members(accessor.PropertyName) = item
             End If
         Next
 

@@ -46,25 +46,25 @@ Partial Public Class Config
         Next
         Return False ' No special characters found
     End Function
-    Private Sub ENV_Probes_Serial_Number_TextChanged(sender As Object, e As EventArgs) Handles Probe_B_Serial_Number.Leave, Probe_A_Serial_Number.Leave
-        Dim invalidChar As String = """"
+    Private Sub ENV_Probes_Serial_Number_Leave(sender As Object, e As EventArgs) Handles Probe_B_Serial_Number.Leave, Probe_A_Serial_Number.Leave
+        Dim quoteMark As String = """"
         setErrorProvider(ErrorProvider1, sender, "")
         ' An empty serial number is allowed and stays unflagged.
         If Not checkSerial(sender, 8, "E") And sender.text.length > 0 And sender.visible = True Then
-            setErrorProvider(ErrorProvider1, sender, "Invalid Serial Number" + vbCrLf + "Serial number format is " + invalidChar + "E" + invalidChar + " followed by 7 digits, (e.g. E3001234)")
+            setErrorProvider(ErrorProvider1, sender, "Invalid Serial Number" + vbCrLf + "Serial number format is " + quoteMark + "E" + quoteMark + " followed by 7 digits, (e.g. E3001234)")
         End If
     End Sub
     '-------------------------------------------------------------------------------------------------------------------------
     'If adding a field add it here. It will automatically verify it during leave and focus change. If will also show it in red
     Private Sub addFieldVerification()
-        Dim maxTemp As Integer
-        Dim minTemp As Integer
+        Dim firstIndex As Integer
+        Dim lastIndex As Integer
         Dim myBox As TextBox
 
         ' Order in numericTextBox matters: every entry before Potential_Transformer_Ratio gets the
         ' plain numeric checks, and from that index onward the entries get the ratio check.
-        maxTemp = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Potential_Transformer_Ratio")
-        For temp = 0 To maxTemp - 1
+        firstIndex = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Potential_Transformer_Ratio")
+        For temp = 0 To firstIndex - 1
             If TypeOf (numericTextBox(temp).myBox) Is TextBox Then
                 myBox = numericTextBox(temp).myBox
                 AddHandler myBox.TextChanged, AddressOf checkNumericTextboxes
@@ -75,26 +75,26 @@ Partial Public Class Config
 
         'if pubbe 3 mode then check Current_I14_Transformer_Ratio
         If NorreLorMode = 1 Then
-            minTemp = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Current_I14_Transformer_Ratio")
+            lastIndex = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Current_I14_Transformer_Ratio")
         Else
-            minTemp = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "AN8DASH8_Ratio")
+            lastIndex = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "AN8DASH8_Ratio")
         End If
 
 
         ' The ratio range runs from Potential_Transformer_Ratio through
         ' Current_I14_Transformer_Ratio when NorreLorMode is 1, otherwise through AN8DASH8_Ratio, so
         ' any ratio box must sit inside that slice.
-        For temp = maxTemp To minTemp
+        For temp = firstIndex To lastIndex
             myBox = numericTextBox(temp).myBox
                 AddHandler myBox.Leave, AddressOf Check_Ratios
         Next
 
-        maxTemp = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Major_Dip_Threshold_Level_1_in_Percent")
-        minTemp = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Major_Dip_Threshold_Level_4_Duration_in_Seconds")
+        firstIndex = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Major_Dip_Threshold_Level_1_in_Percent")
+        lastIndex = Array.FindIndex(numericTextBox, Function(f) f.myBox.name = "Major_Dip_Threshold_Level_4_Duration_in_Seconds")
         ' The dip handlers are wired only when both end boxes exist; leaving the tab page also
         ' re-runs the dip check.
-        If maxTemp <> -1 AndAlso minTemp <> -1 Then
-            For temp = maxTemp To minTemp
+        If firstIndex <> -1 AndAlso lastIndex <> -1 Then
+            For temp = firstIndex To lastIndex
                 myBox = numericTextBox(temp).myBox
                     AddHandler myBox.Leave, AddressOf majorDipFields
             Next

@@ -3,7 +3,7 @@ Partial Public Class Config
     Inherits Form
 
 
-    Private Sub Analog_4_Channel_Unit_SelectedIndexChanged(sender As Object, e As EventArgs) Handles AN4_E_Channel_Unit.TextChanged, AN4_E_Channel_Unit.LostFocus
+    Private Sub Analog_4_Channel_Unit_TextChanged(sender As Object, e As EventArgs) Handles AN4_E_Channel_Unit.TextChanged, AN4_E_Channel_Unit.LostFocus
 
         ' Free text typed into the unit box is added to the list, once the box is left, so it can
         ' be selected again later.
@@ -134,7 +134,7 @@ Partial Public Class Config
         'relays not to be seen, frame 3 excluded
         Dim actPan As Panel
         Dim actChar As String
-        Dim actInd As Integer
+        Dim relayNumber As Integer
         Dim chkbx As CheckBox
         For i As Integer = 0 To gbRelay.Controls.Count - 1
             If TypeOf gbRelay.Controls.Item(i) Is Panel Then
@@ -146,11 +146,11 @@ Partial Public Class Config
                         ' character is not a digit, so every checkbox inside these panels must end
                         ' in one.
                         actChar = actPan.Controls.Item(j).Name(actPan.Controls.Item(j).Name.Length - 1)
-                        actInd = CInt(actChar)
+                        relayNumber = CInt(actChar)
                         chkbx = actPan.Controls.Item(j)
                         ' When state is True, only relay-1 checkboxes stay visible. The others are
                         ' also unchecked so a hidden relay cannot stay selected.
-                        If state = True And actInd <> 1 Then
+                        If state = True And relayNumber <> 1 Then
                             chkbx.Visible = False
                             chkbx.Checked = False
                         Else

@@ -88,9 +88,7 @@ Partial Public Class Config
 
     Private Sub mOpen_Click(sender As System.Object, e As System.EventArgs)
 
-        Dim MyDesktop As String
         Dim MyDocuments As String
-        MyDesktop = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
         MyDocuments = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
 
         If OpenFileDialog1.InitialDirectory = Nothing OrElse myStatusLabel1.Text = "" Then
@@ -134,7 +132,7 @@ Partial Public Class Config
     Public Sub OpenFile(ByVal filename As String, ByVal NorreLorType As String)
         Dim SetupList As New ArrayList
 
-        Dim response As String = ""
+        Dim line As String = ""
         Dim fwVersion As String = ""
         Dim AcqMode As String = "HIGH_ACCURACY"
         Dim s() As String
@@ -162,12 +160,12 @@ Partial Public Class Config
             SetupList.Clear()
             'load file to setupList array
             Do
-                response = objReader.ReadLine()
-                If response IsNot Nothing Then
-                    SetupList.Add(response)
+                line = objReader.ReadLine()
+                If line IsNot Nothing Then
+                    SetupList.Add(line)
 
                 End If
-            Loop Until response Is Nothing
+            Loop Until line Is Nothing
             objReader.Close()
 
             ' This runs before parsing. It clears the module serial numbers and types, disables
@@ -250,7 +248,7 @@ Partial Public Class Config
                     uPMU_Model = 2
                 Else
                     AcqMode = "HIGH_ACCURACY"
-                    uPMU_Model = 0
+                    uPMU_Model = EnumNorreLor.PMU
                 End If
 
 
@@ -381,8 +379,6 @@ Partial Public Class Config
 
             'Setup.ini file not found
             If filename.Length = 0 Then
-                Dim MyDocuments As String
-                MyDocuments = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
                 filename = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Setup.ini"
             End If
 
@@ -410,10 +406,10 @@ Partial Public Class Config
 
                 PleaseWait.Show()
                 System.Windows.Forms.Application.DoEvents()
-                ' The V and VR models need DefEngetup run before the template is written out.
+                ' The V and VR models need DefEnergy run before the template is written out.
                 If rdNorreLor3V.Checked = True Or rdNorreLor3VR.Checked = True Then
                     'request requirement 001
-                    DefEngetup(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, True)
+                    DefEnergy(rdNorreLor3V.Checked, rdNorreLor3VR.Checked, True)
                 End If
 
                 setupArray.Clear()
@@ -436,17 +432,17 @@ Partial Public Class Config
                 WriteSetup(setupArray, SetupList)
                 ' The target file is truncated when the writer opens, once the template is chosen
                 ' and filled in.
-                Dim objReader As New System.IO.StreamWriter(filename)
+                Dim objWriter As New System.IO.StreamWriter(filename)
                 ' Two comment lines come first: the application name with its version, and the
                 ' local save time in short general format.
-                objReader.WriteLine("; ------ " & My.Application.Info.AssemblyName & String.Format(" {0}", My.Application.Info.Version.ToString()))
-                objReader.WriteLine("; ------ Date: " & Now().ToString("g"))
+                objWriter.WriteLine("; ------ " & My.Application.Info.AssemblyName & String.Format(" {0}", My.Application.Info.Version.ToString()))
+                objWriter.WriteLine("; ------ Date: " & Now().ToString("g"))
 
 
                 For i As Integer = 0 To SetupList.Count - 1
-                    objReader.WriteLine(SetupList(i))
+                    objWriter.WriteLine(SetupList(i))
                 Next
-                objReader.Close()
+                objWriter.Close()
                 Timer1.Enabled = True
                 Timer1.Start()
 
@@ -504,12 +500,12 @@ Partial Public Class Config
     Private Sub PrintDocument1_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
         Static i As Integer = 0
         Dim bitMap As New Bitmap(ConfigTab.TabPages.Item(i).Width, ConfigTab.TabPages.Item(i).Height)
-        Dim TabPage As TabPage = Me.ConfigTab.SelectedTab
+        Dim selectedPage As TabPage = Me.ConfigTab.SelectedTab
 
         ' The selected tab is drawn unscaled at the top-left of the margin bounds, as a single
         ' page.
-        TabPage.DrawToBitmap(bitMap, TabPage.DisplayRectangle)
-        drawChildren(TabPage, bitMap, Point.Empty)
+        selectedPage.DrawToBitmap(bitMap, selectedPage.DisplayRectangle)
+        drawChildren(selectedPage, bitMap, Point.Empty)
         e.Graphics.DrawImage(bitMap, e.MarginBounds.X, e.MarginBounds.Y, bitMap.Width, bitMap.Height)
         bitMap.Dispose()
         bitMap = Nothing
@@ -522,8 +518,7 @@ Partial Public Class Config
         PageSetupDialog1.PageSettings = New System.Drawing.Printing.PageSettings
         PageSetupDialog1.PrinterSettings = New System.Drawing.Printing.PrinterSettings
         PageSetupDialog1.ShowNetwork = False
-        Dim option2 As DialogResult = PageSetupDialog1.ShowDialog()
-        If (option2 = DialogResult.OK) Then
+        If (PageSetupDialog1.ShowDialog() = DialogResult.OK) Then
             printSettings.Clear()
             ' The order is fixed: Margins, PaperSize, Landscape, PrinterName, PrintRange. The
             ' preview reads them by index.
@@ -542,8 +537,7 @@ Partial Public Class Config
     End Sub
 #End Region
 
-    Private Function SelectSetup(ByVal selectfirmware As Integer, ByVal isGEDatalake As Boolean, ByVal isSpecialSetup As Boolean) As ArrayList
-        Dim setupList As New ArrayList
+    Private Function SelectSetup(ByVal firmwareIndex As Integer, ByVal isGEDatalake As Boolean, ByVal isSpecialSetup As Boolean) As ArrayList
         Dim setupStr As String = "Setup2"
         Dim specialTxt As String = ""
 
@@ -560,19 +554,18 @@ Partial Public Class Config
         End If
 
         If NorreLorMode = 2 Then
-            setupStr = selectfirmware & "a"
+            setupStr = firmwareIndex & "a"
         ElseIf NorreLorMode = 4 AndAlso isGEDatalake = True Then
-            setupStr = selectfirmware & "b"
+            setupStr = firmwareIndex & "b"
         Else
-            setupStr = selectfirmware
+            setupStr = firmwareIndex
         End If
 
         ' The resource name is built from the prefix, specialTxt and setupStr. For example, mode
         ' 1, high accuracy and firmware 3 give "Setup_HA3.ini". Mode 2, a special setup and
         ' firmware 6 give "SetupX6a.ini". Mode 4 with isGEDatalake and firmware 6 gives
         ' "Setup6b.ini". A resource must exist for every combination that can be reached.
-        setupList = LoadResourceFile("PelteMex.Setup" + specialTxt + setupStr + ".ini", False)
-        Return setupList
+        Return LoadResourceFile("PelteMex.Setup" + specialTxt + setupStr + ".ini", False)
     End Function
 
 

@@ -4,24 +4,24 @@ Partial Public Class Config
 #Region "TAB_Control"
     'Select the tab specified by tabName
     Private Sub selectTab(tabName As String, nodeLevel As Integer, nodeIndex As Integer)
-        Dim tabpage As Integer
+        Dim pageIndex As Integer
         Dim cb As CheckBox
         Dim ctrlPanel() As Panel = {Trigger_Relay_On_Snapshot, Trigger_Relay_On_Dip, Trigger_Relay_On_Swell, Trigger_Relay_On_Interruption, Trigger_Relay_On_Overfrequency, Trigger_Relay_On_Underfrequency, Trigger_Relay_On_Major_Dip, Trigger_Relay_On_AN1_Dip, Trigger_Relay_On_AN1_Swell, Trigger_Relay_On_AN2_Dip, Trigger_Relay_On_AN2_Swell, Trigger_Relay_On_AN3_Dip, Trigger_Relay_On_AN3_Swell, Trigger_Relay_On_AN4_Dip, Trigger_Relay_On_AN4_Swell, Trigger_Relay_On_AN1_AN2_Dip, Trigger_Relay_On_AN1_AN2_Swell, Trigger_Relay_On_AN3_AN4_Dip, Trigger_Relay_On_AN3_AN4_Swell, Trigger_Relay_On_DIG1_Dip, Trigger_Relay_On_DIG1_Swell, Trigger_Relay_On_Waveshape_Change, Trigger_Relay_On_Impulse, Trigger_Relay_On_Phase_Current, Trigger_Relay_On_Neutral_Current, Trigger_Relay_On_Earth_Current, Trigger_Relay_On_I6_Current, Trigger_Relay_On_I7_Current, Trigger_Relay_On_I8_Current, Trigger_Relay_On_I9_Current, Trigger_Relay_On_I10_Current, Trigger_Relay_On_I11_Current, Trigger_Relay_On_I12_Current, Trigger_Relay_On_I13_Current, Trigger_Relay_On_I14_Current, Trigger_Relay_On_Voltage_2_L1_Dip, Trigger_Relay_On_Voltage_2_L2_Dip, Trigger_Relay_On_Voltage_2_L3_Dip, Trigger_Relay_On_Voltage_2_L1_Swell, Trigger_Relay_On_Voltage_2_L2_Swell, Trigger_Relay_On_Voltage_2_L3_Swell}
         ' IndexOfKey returns -1 when no page has this key. In that case the selection and layout
         ' are left unchanged.
-        tabpage = ConfigTab.TabPages.IndexOfKey(tabName)
+        pageIndex = ConfigTab.TabPages.IndexOfKey(tabName)
         Dim shiftHt As Integer = 0
         Dim compCtrl() As Object = {lbKYZ_Relay_in_Wh_per_Pulse, KYZ_Relay_in_Wh_per_Pulse, PictureBox31, lbKYZ_Relay_Wh_Channel_Select, KYZ_Relay_Wh_Channel_Select, PictureBox285}
         ' Targets are recomputed from the Peak Demand row on every call, so repeated visits do not
         ' add up the shift. If that label's Y is 100, the Wh-per-pulse label goes to 127, or 162
         ' with the 35 shift. The order must match compCtrl.
-        Dim orgLocx() As Integer = {lbPeak_Demand_Interval_In_Minutes.Location.Y + 27, Peak_Demand_Interval_In_Minutes.Location.Y + 28, PictureBox28.Location.Y + 27, lbPeak_Demand_Interval_In_Minutes.Location.Y + 53, Peak_Demand_Interval_In_Minutes.Location.Y + 54, PictureBox28.Location.Y + 53}
+        Dim targetY() As Integer = {lbPeak_Demand_Interval_In_Minutes.Location.Y + 27, Peak_Demand_Interval_In_Minutes.Location.Y + 28, PictureBox28.Location.Y + 27, lbPeak_Demand_Interval_In_Minutes.Location.Y + 53, Peak_Demand_Interval_In_Minutes.Location.Y + 54, PictureBox28.Location.Y + 53}
         Dim KYZIsOn As Boolean = False
 
-        Dim gbMarginTop As Integer = 11
+        Dim gbMarginBottom As Integer = 11
 
-        If tabpage <> -1 Then
-            ConfigTab.SelectedIndex = tabpage
+        If pageIndex <> -1 Then
+            ConfigTab.SelectedIndex = pageIndex
             changeBackcolorTextbox(False, {Probe_A_Overtemperature_Threshold_in_Deg_C, Probe_A_Undertemperature_Threshold_in_Deg_C, Probe_A_Temperature_Event_Hysteresis_in_Deg_C, Probe_B_Overtemperature_Threshold_in_Deg_C, Probe_B_Undertemperature_Threshold_in_Deg_C, Probe_B_Temperature_Event_Hysteresis_in_Deg_C})
             If ConfigTab.SelectedTab.Name = "pgeACC" Then
             ElseIf ConfigTab.SelectedTab.Name = "pgeRelay" Or ConfigTab.SelectedTab.Name = "pgeTrigAux" Then
@@ -69,12 +69,12 @@ Partial Public Class Config
                 End If
 
                 For j = 0 To UBound(compCtrl)
-                    compCtrl(j).Location = New System.Drawing.Point(compCtrl(j).Location.X, orgLocx(j) + shiftHt)
+                    compCtrl(j).Location = New System.Drawing.Point(compCtrl(j).Location.X, targetY(j) + shiftHt)
                 Next
 
                 ' This must run after the move loop because it reads the channel selector's new
                 ' position.
-                gbPowerEnergy.Size = New System.Drawing.Point(gbPowerEnergy.Size.Width, KYZ_Relay_Wh_Channel_Select.Location.Y + KYZ_Relay_Wh_Channel_Select.Size.Height + gbMarginTop)
+                gbPowerEnergy.Size = New System.Drawing.Point(gbPowerEnergy.Size.Width, KYZ_Relay_Wh_Channel_Select.Location.Y + KYZ_Relay_Wh_Channel_Select.Size.Height + gbMarginBottom)
             End If
         End If
     End Sub

@@ -334,7 +334,7 @@ Partial Public Class Config
     ''' energy; SaveFile forces these values for them before writing (isSave), the page's defaults
     ''' button for any model, with the same values.
     ''' </summary>
-    Private Sub DefEngetup(ByVal isV As Boolean, ByVal isVR As Boolean, ByVal isSave As Boolean)
+    Private Sub DefEnergy(ByVal isV As Boolean, ByVal isVR As Boolean, ByVal isSave As Boolean)
         'Begin Energy Def Values
         Record_Energy_Metering.Checked = Not (isV OrElse isVR)
         Energy_Metering_Interval_in_Minutes.Text = "15"

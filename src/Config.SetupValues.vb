@@ -443,7 +443,7 @@ Partial Public Class Config
                                         Dim sub_tab As TabControl
                                         'If control is a tab
                                         sub_tab = CType(tab.TabPages(i).Controls.Item(sub_control), TabControl)
-                                        'Look into each tap
+                                        'Look into each tab
                                         For Each tb As TabPage In sub_tab.TabPages
 
                                             For sub_tab_controls As Integer = 0 To tb.Controls.Count - 1

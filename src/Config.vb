@@ -9,14 +9,11 @@ Partial Public Class Config
 
         ' Static, so these values survive between calls, whichever control raised them.
         Static obj(1) As String
-        Static aNmesDual(5) As Boolean
-        Dim aNmes() As CheckBox = {Phase_Current_Events, Neutral_Current_Events, Earth_Current_Events}
-        Dim aPanels() As Panel = {Current_I9_associated_to_Voltage, Current_I10_associated_to_Voltage, Current_I11_associated_to_Voltage}
-        Dim aPhNames() As ComboBox = {AN1_E_Range, AN2_E_Range, AN3_E_Range, AN4_E_Range, AN1_and_AN2_Measurement_Mode, AN3_and_AN4_Measurement_Mode}
+        Dim anRangeBoxes() As ComboBox = {AN1_E_Range, AN2_E_Range, AN3_E_Range, AN4_E_Range, AN1_and_AN2_Measurement_Mode, AN3_and_AN4_Measurement_Mode}
         Dim chRatio() As TextBox = {AN1_E_Channel_Ratio, AN2_E_Channel_Ratio, AN3_E_Channel_Ratio, AN4_E_Channel_Ratio}
         ' Partner index for each entry of the chkATT list, pairing 0 with 1 and 2 with 3, used to
         ' reach the paired range and ratio fields.
-        Dim secLine() As Integer = {1, 0, 3, 2}
+        Dim partnerIndex() As Integer = {1, 0, 3, 2}
 
         ' The branch is chosen from the sender's Name through late binding, so sender must expose
         ' Name, and also Checked or SelectedItem for the branches that read them. A control
@@ -56,7 +53,7 @@ Partial Public Class Config
             Case "Enable_Event_Summary_Email"
                 enable_disable_Obj(sender.Checked, Event_Summary_Email_To_1, Event_Summary_Email_To_2, Event_Summary_Email_To_3, Event_Summary_Email_CC_1, Event_Summary_Email_CC_2, Event_Summary_Email_CC_3, Event_Summary_Email_BCC_1, Event_Summary_Email_BCC_2, Event_Summary_Email_BCC_3,
                                                    lbEvent_Summary_Email_To_1, lbEvent_Summary_Email_To_2, lbEvent_Summary_Email_To_3, lbEvent_Summary_Email_CC_1, lbEvent_Summary_Email_CC_2, lbEvent_Summary_Email_CC_3, lbEvent_Summary_Email_BCC_1, lbEvent_Summary_Email_BCC_2, lbEvent_Summary_Email_BCC_3)
-                If CBool(sender.checked) Then
+                If sender.checked Then
                     verifyEmailBlanks(27, 29, 30, 35, emails(27))
                 Else
                     ' Unticking clears only the error on Event_Summary_Email_To_1, by passing an
@@ -334,14 +331,14 @@ Partial Public Class Config
                 If sender.checked Then
                     Dim CHK(3) As CheckBox
                     CHK = {chkATT12, chkATT2a, chkATT34, chkATT2b}
-                    ' The Case guarantees sender is one of these four, so idx is 0 to 3. secLine
+                    ' The Case guarantees sender is one of these four, so idx is 0 to 3. partnerIndex
                     ' gives the partner: ticking chkATT34 (idx 2) disables the range and ratio of
-                    ' entries 2 and 3, since secLine(2) is 3. Unticking re-enables nothing here.
-                    Dim idx As Integer = Array.FindIndex(CHK, Function(x) x Is CType(sender, CheckBox))
-                    aPhNames(idx).Enabled = False
-                    aPhNames(secLine(idx)).Enabled = False
+                    ' entries 2 and 3, since partnerIndex(2) is 3. Unticking re-enables nothing here.
+                    Dim idx As Integer = Array.FindIndex(CHK, Function(x) x Is sender)
+                    anRangeBoxes(idx).Enabled = False
+                    anRangeBoxes(partnerIndex(idx)).Enabled = False
                     chRatio(idx).Enabled = False
-                    chRatio(secLine(idx)).Enabled = False
+                    chRatio(partnerIndex(idx)).Enabled = False
                 End If
             Case "Record_Current_TDD"
                 enable_disable_Obj(Record_Current_TDD.Checked, Current_Harmonics_Distortion, lbCurrent_Harmonics_Distortion, PictureBox42)
@@ -417,10 +414,10 @@ Partial Public Class Config
                     showIOTTags(3)
                     ' only GE_IOT_Relay has DIG1-3, ANx_x, INxCx
                 ElseIf sender.selectedItem = "MQTT" OrElse sender.selectedItem = "QubeScan" Then
-                    showIOTTags(1)
+                    showIOTTags(MQTT)
                     ' only MQTT has this option
                 ElseIf sender.selectedItem = "HTTP" OrElse sender.selectedItem.contains("Datalake") Then
-                    showIOTTags(2)
+                    showIOTTags(HTTP)
                     '  don Not allow HTTP or Datalake To have DIG1-3 checkboxes
                 End If
             Case "Phase_Current_Events", "Neutral_Current_Events", "Earth_Current_Events", "Current_I6_Events", "Current_I7_Events", "Current_I8_Events", "Current_I9_Events", "Current_I10_Events", "Current_I11_Events", "Current_I12_Events", "Current_I13_Events", "Current_I14_Events" 'TAG0224

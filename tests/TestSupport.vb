@@ -24,8 +24,8 @@ Public Module TestSupport
                                    For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If open.Modal Then
                                            ' Mono's message box draws its text, which it keeps in a field.
-                                           Dim text = open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                           seen.Add(If(text?.GetValue(open), "") & " " & String.Join(" ", open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & open.Text)
+                                           Dim textField = open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           seen.Add(If(textField?.GetValue(open), "") & " " & String.Join(" ", open.Controls.Cast(Of Control).Select(Function(c) c.Text)) & " " & open.Text)
                                            open.DialogResult = result
                                        End If
                                    Next
