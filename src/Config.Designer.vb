@@ -3171,7 +3171,7 @@ Partial Class Config
                 ElseIf TypeOf ctrl Is Button Then
                     ctrl.Size = New Size(Math.Max(100, ctrl.PreferredSize.Width + 10), 26)
                 Else
-                    CType(ctrl, Object).AutoSize = True
+                    ctrl.AutoSize = True
                     ctrl.Size = ctrl.PreferredSize
                 End If
                 ctrl.Location = New Point(x, y)

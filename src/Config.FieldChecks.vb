@@ -260,7 +260,7 @@ Partial Public Class Config
     Private majordipFlag As Integer
     ' flagIPFixed's last result, as getLeaveFlag reads it.
     Private NetworkResult As Integer
-    ' Nothing raises it yet; a positive value would keep the tab as majordipFlag does.
+    ' Never set; a positive value would keep the tab as majordipFlag does.
     Private FixVoltConn As Integer
 
     Const rangeMsg As String = "The minimum must not be above the maximum"

@@ -37,9 +37,6 @@ Partial Public Class Config
         Handles Record_AN1_AN2_Differential_Channel.SelectedIndexChanged, AN1_AN2_Swell_Events.SelectedIndexChanged,
         AN1_AN2_Dip_Events.SelectedIndexChanged, Record_AN3_AN4_Differential_Channel.SelectedIndexChanged, AN3_AN4_Swell_Events.SelectedIndexChanged, AN3_AN4_Dip_Events.SelectedIndexChanged
 
-        Dim cbAnalogs() As ComboBox = {Record_AN1_E_Channel, Record_AN2_E_Channel, Record_AN3_E_Channel, Record_AN4_E_Channel}
-
-
         ' Index 1 is the enabling choice. Setting the index back to 0 raises SelectedIndexChanged
         ' again, which skips this check and lets checkRelays clear the relay tag for the same
         ' combo.
@@ -95,9 +92,7 @@ Partial Public Class Config
 
     Private Sub btnRLY1_Click(sender As Object, e As EventArgs) Handles btnRLY1.Click
         ' The button always clears every relay checkbox; it never sets them.
-        Dim s As Boolean = False
-
-        checkAllRelays(s)
+        checkAllRelays(False)
     End Sub
 
     ''' <summary>
@@ -181,7 +176,6 @@ Partial Public Class Config
         ' every case unnoticed.
         Select Case sender.name
             Case "Phase_To_Neutral_Events", "Phase_To_Phase_Events"
-                Dim cbPhase As ComboBox = sender
                 ' The dip, swell and interruption relays are disabled only when both combos are at
                 ' index 1. Index 1 on just one of them still leaves the relays enabled.
                 If Phase_To_Neutral_Events.SelectedIndex = 1 And Phase_To_Phase_Events.SelectedIndex = 1 Then relayEnabled = False

@@ -120,48 +120,48 @@ Partial Public Class Config
 
             Select Case sender.name
                 Case "pgeGenInfo"
-                    Flag = invalidField(CStr(sender.name), siteid)
+                    Flag = invalidField(sender.name, siteid)
                 Case "pgeACV"
-                    Flag = invalidField(CStr(sender.name), csCtrl)
+                    Flag = invalidField(sender.name, csCtrl)
                 Case "pgeACC"
-                    Flag = invalidField(CStr(sender.name), phCurrents)
+                    Flag = invalidField(sender.name, phCurrents)
                 Case "pgeAdC"
-                    Flag = invalidField(CStr(sender.name), AddphCurrents)
+                    Flag = invalidField(sender.name, AddphCurrents)
                 Case "pgeAuxIn"
-                    Flag = invalidField(CStr(sender.name), auxIO)
+                    Flag = invalidField(sender.name, auxIO)
                 Case "pgeTrigVolt"
                     constrainedCopyArray(numericTextBox, 5, svCtrl, 0, 24, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), svCtrl)
+                    Flag = invalidField(sender.name, svCtrl)
                 Case "pgeDStream"
                     ' Entries 30 to 39 fill slots 0 to 9, and entries 165 to 166 fill slots 10 and
                     ' 11.
                     constrainedCopyArray(numericTextBox, 30, dsCtrl, 0, 9, GetType(TextBox))
                     constrainedCopyArray(numericTextBox, 165, dsCtrl, 10, 1, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), dsCtrl)
+                    Flag = invalidField(sender.name, dsCtrl)
                 Case "pgeTrigCur"
                     constrainedCopyArray(numericTextBox, 40, TrigCurr, 0, 23, GetType(TextBox))
                     constrainedCopyArray(numericTextBox, 169, TrigCurr, 24, 5, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), TrigCurr)
+                    Flag = invalidField(sender.name, TrigCurr)
                 Case "pgeAddTrigCur"
                     constrainedCopyArray(numericTextBox, 64, TrigCurr, 0, 23, GetType(TextBox))
                     constrainedCopyArray(numericTextBox, 175, TrigCurr, 24, 5, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), TrigCurr)
+                    Flag = invalidField(sender.name, TrigCurr)
                 Case "pgeTrigAux"
                     constrainedCopyArray(numericTextBox, 88, TrigAux, 0, 20, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), TrigAux)
+                    Flag = invalidField(sender.name, TrigAux)
                 Case "pgeEnv1"
                     envCtrl(0) = Probe_A_Serial_Number
                     envCtrl(1) = Probe_B_Serial_Number
                     constrainedCopyArray(numericTextBox, 106, envCtrl, 2, 11, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), envCtrl)
+                    Flag = invalidField(sender.name, envCtrl)
                 Case "pgeTrend"
                     constrainedCopyArray(numericTextBox, 118, trdCtrl, 0, 46, GetType(TextBox))
-                    Flag = invalidField(CStr(sender.name), trdCtrl)
+                    Flag = invalidField(sender.name, trdCtrl)
                 Case "pgeMains"
-                    Flag = invalidField(CStr(sender.name), mflk)
+                    Flag = invalidField(sender.name, mflk)
 
                 Case "pgeComm"
-                    Flag = invalidField(CStr(sender.name), comm)
+                    Flag = invalidField(sender.name, comm)
                     If Flag = False Then
                         ' Results 1, 2 and 3 block leaving the page and show a message. Any other
                         ' result lets the user leave.
@@ -180,7 +180,7 @@ Partial Public Class Config
 
                     End If
                 Case "pgeModSnmp"
-                    Flag = invalidField(CStr(sender.name), snmp)
+                    Flag = invalidField(sender.name, snmp)
                 Case "pgeEmailS", "pgeEmailIn", "pgeEmailOut"
                     Dim tmp = ConfigTab.TabPages.Item(sender.name)
                     ' Text boxes are taken from the page itself and one level inside group boxes.
@@ -201,12 +201,12 @@ Partial Public Class Config
                             End With
                         End If
                     Next
-                    Flag = invalidField(CStr(sender.name), emCtrl)
+                    Flag = invalidField(sender.name, emCtrl)
                 Case "pgeSecurity"
                     ' Any non-empty error text on the field keeps the user on this page.
-                    Flag = IIf(ErrorProvider1.GetError(Display_Passcode) <> "", True, False)
+                    Flag = ErrorProvider1.GetError(Display_Passcode) <> ""
                 Case "pgeIOT"
-                    Flag = IIf(ErrorProvider1.GetError(Note_4) <> "", True, False)
+                    Flag = ErrorProvider1.GetError(Note_4) <> ""
             End Select
         End If
         Return Flag

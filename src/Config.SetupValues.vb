@@ -210,10 +210,10 @@ Partial Public Class Config
     Private Sub setDigitalEvents(ByVal counter As Integer, ByVal keyName As String, ByVal value As String, ByRef dLow As Boolean, ByRef dHigh As Boolean)
 
         If keyName = "Enable_DIG1_Low_Event" Then
-            dLow = IIf(value = "ON", True, False)
+            dLow = value = "ON"
 
         ElseIf keyName = "Enable_DIG1_High_Event" Then
-            dHigh = IIf(value = "ON", True, False)
+            dHigh = value = "ON"
 
         End If
 
@@ -267,7 +267,7 @@ Partial Public Class Config
                     Else
                         ' Only runs when no model radio is checked. "NorreLor 3e" becomes "microPMUe"
                         ' and then "microPMU".
-                        If Me.NorreLorMode = MQTT AndAlso uPMU_Model = EnumNorreLor.PMU Then
+                        If Me.NorreLorMode = 1 AndAlso uPMU_Model = EnumNorreLor.PMU Then
                             line = line.Replace("NorreLor 3", "microPMU")
                             line = line.Replace("microPMUb", "microPMU")
                             line = line.Replace("microPMUe", "microPMU")
@@ -509,11 +509,11 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' MQTT mode uses the PMU section table. The first entry whose name matches is returned.
+    ''' Synchrophasor mode (NorreLorMode 1) uses the PMU section table. The first entry whose name matches is returned.
     ''' </summary>
     Private Function getTabpages(ByVal section As String) As Array
 
-        If Me.NorreLorMode = MQTT Then
+        If Me.NorreLorMode = 1 Then
             For i = 0 To UBound(setupPMUSect)
                 If section = setupPMUSect(i).sectionName Then
                     Return setupPMUSect(i).tabName
